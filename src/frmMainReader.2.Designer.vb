@@ -1,0 +1,60 @@
+Partial Class frmMainReader
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DelayTimerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DispayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReaderConfigurationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblIPAddress As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblComputerName As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt01 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblDeviceName1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt21 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt11 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents dg As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents lblStatus As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblAnt31 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents WebServiceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BatchNumberPollingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblDeviceName2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt02 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt12 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt22 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblAnt32 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblExit As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblEntry As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UserNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasswordToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents URLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NetworkDomainToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UserToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SyncARGTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LabelFormatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PathToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RescanTimerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSQLServer As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblSQLDatabase As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblImportStatus As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents ToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckNavisionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PinkTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents YellowTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileNameFormat2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DelayTimeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    Private WithEvents m_tmrRefreshStatus As System.Windows.Forms.Timer
+    Private WithEvents m_tmrChangePhotocellStatus As System.Windows.Forms.Timer
+End Class

@@ -1,0 +1,605 @@
+Option Explicit On
+
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinEditors
+Imports Infragistics.Win
+Imports System.Data.Sql
+Imports System.Data.SqlTypes
+Imports System.Data.SqlClient
+Imports System.IO
+
+Partial Public Class frmMainReader_V2
+    Inherits System.Windows.Forms.Form
+
+#Region "Members"
+
+#End Region
+
+#Region "Configurations"
+
+    ''' <summary>
+    ''' The web-service settings below share one pattern. The stored value, not the prompt's default
+    ''' text, decides whether a row is inserted or updated.
+    ''' </summary>
+    Private Sub PasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasswordToolStripMenuItem.Click
+
+
+        Dim prompt As String
+        Dim newPassword As String
+        Dim currentPassword As String
+
+        prompt = "Enter web serivce password"
+        currentPassword = clsDbhConfiguration.GetValue("wsPassword")
+        If String.IsNullOrEmpty(currentPassword) Then
+            currentPassword = "[Blank]"
+        End If
+        newPassword = InputBox(prompt, "Web Serivce Password", currentPassword)
+        ' Re-read because currentPassword may now hold the "[Blank]" display text, which would
+        ' wrongly send an empty setting down the Update path.
+        currentPassword = clsDbhConfiguration.GetValue("wsPassword")
+        If String.IsNullOrEmpty(currentPassword) Then
+            clsDbhConfiguration.Insert("wsPassword", newPassword, "Web service password")
+        Else
+            clsDbhConfiguration.Update("wsPassword", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", newPassword))
+        End If
+
+    End Sub
+
+    Private Sub URLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLToolStripMenuItem.Click
+
+        Dim prompt As String
+        Dim newPath As String
+        Dim currentPath As String
+
+        prompt = "Enter web serivce url"
+        currentPath = clsDbhConfiguration.GetValue("wsURL")
+        If String.IsNullOrEmpty(currentPath) Then
+            currentPath = "[Blank]"
+        End If
+        newPath = InputBox(prompt, "Web Serivce URL", currentPath)
+        currentPath = clsDbhConfiguration.GetValue("wsURL")
+        If String.IsNullOrEmpty(currentPath) Then
+            clsDbhConfiguration.Insert("wsURL", newPath, "Web service url")
+        Else
+            clsDbhConfiguration.Update("wsURL", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", newPath))
+        End If
+
+    End Sub
+
+    Private Sub NetworkDomainToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetworkDomainToolStripMenuItem.Click
+
+        Dim prompt As String
+        Dim strNewValue As String
+        Dim strCurrentValue As String
+
+        prompt = "Enter web serivce domain"
+        strCurrentValue = clsDbhConfiguration.GetValue("wsDomain")
+        If String.IsNullOrEmpty(strCurrentValue) Then
+            strCurrentValue = "[Blank]"
+        End If
+        strNewValue = InputBox(prompt, "Web Serivce URL", strCurrentValue)
+        strCurrentValue = clsDbhConfiguration.GetValue("wsDomain")
+        If String.IsNullOrEmpty(strCurrentValue) Then
+            clsDbhConfiguration.Insert("wsDomain", strNewValue, "Web service domain")
+        Else
+            clsDbhConfiguration.Update("wsDomain", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", strNewValue))
+        End If
+
+    End Sub
+
+    Private Sub UserToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserToolStripMenuItem.Click
+
+        Dim myDialogResult As System.Windows.Forms.DialogResult
+
+        clsAppConfigSettings.WriteSetting("Mode", "User")
+
+        myDialogResult = MessageBox.Show("Application must restart for the change to take affect. Do you want to restart application now?", "Restart Application", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+        If myDialogResult = DialogResult.Yes Then
+            Application.Restart()
+        End If
+
+    End Sub
+
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+
+        Me.Close()
+
+    End Sub
+
+    Private Sub SyncARGTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SyncARGTToolStripMenuItem.Click
+
+        Dim strPromt As String
+        Dim intNewTimerValue As String
+        Dim intCurrentTimerValue As String
+
+
+        strPromt = "Enter Sync ARGT Timer in hours"
+        intCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
+        If String.IsNullOrEmpty(intCurrentTimerValue) Then
+            ' Shown as the dialog default only. Nothing is stored until the user enters a numeric
+            ' value.
+            intCurrentTimerValue = 30
+        End If
+RevalidateInput:
+        intNewTimerValue = InputBox(strPromt, "Sync ARGT Timer", intCurrentTimerValue)
+        ' InputBox returns "" on Cancel, so empty input leaves without saving. Any other
+        ' non-numeric text re-prompts.
+        If Not IsNumeric(intNewTimerValue) Then
+            If String.IsNullOrEmpty(intNewTimerValue) Then
+                Exit Sub
+            Else
+                strPromt = "Value has to be numeric only. Enter Sync ARGT Timer in hours"
+                GoTo RevalidateInput
+            End If
+        Else
+            intCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
+            If String.IsNullOrEmpty(intCurrentTimerValue) Then
+                ' IsNumeric accepts decimals, and CInt rounds them to even, so "2.5" is stored as
+                ' 2 and "3.5" as 4.
+                clsDbhConfiguration.Insert("SyncARGTTimer", CInt(intNewTimerValue), "Sync ARGT Timer - in number of hours")
+            Else
+                clsDbhConfiguration.Update("SyncARGTTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(intNewTimerValue)))
+            End If
+            ' Only this timer keeps an in-memory copy. The rescan timer below is written to
+            ' configuration alone.
+            m_intSyncARGTTimer = CInt(intNewTimerValue)
+        End If
+
+    End Sub
+
+    Private Sub RescanTimerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RescanTimerToolStripMenuItem.Click
+
+        Dim strPromt As String
+        Dim intNewTimerValue As String
+        Dim intCurrentTimerValue As String
+
+        strPromt = "Enter Sync Rescan Timer in minutes"
+        intCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
+        If String.IsNullOrEmpty(intCurrentTimerValue) Then
+            intCurrentTimerValue = 30
+        End If
+RevalidateInput:
+        intNewTimerValue = InputBox(strPromt, "Rescan Timer", intCurrentTimerValue)
+        If Not IsNumeric(intNewTimerValue) Then
+            If String.IsNullOrEmpty(intNewTimerValue) Then
+                Exit Sub
+            Else
+                strPromt = "Value has to be numeric only. Enter Rescan Timer in minutes"
+                GoTo RevalidateInput
+            End If
+        Else
+            intCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
+            If String.IsNullOrEmpty(intCurrentTimerValue) Then
+                clsDbhConfiguration.Insert("ReturnTimer", CInt(intNewTimerValue), "Rescan Timer in minutes")
+            Else
+                clsDbhConfiguration.Update("ReturnTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(intNewTimerValue)))
+            End If
+        End If
+
+    End Sub
+
+#End Region
+
+#Region "background bgImport"
+
+    Private Sub bgImport_Start()
+
+        Try
+            Application.DoEvents()
+            bgImport.WorkerSupportsCancellation = True
+            ' RunWorkerAsync throws if the worker is still busy. That exception is logged here
+            ' rather than raised.
+            bgImport.RunWorkerAsync()
+
+        Catch ex As Exception
+            Logging("bgImport_Start - " & ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub bgImport_Stop()
+
+        Try
+            bgImport.CancelAsync()
+
+        Catch ex As Exception
+            Logging("bgImport_Stop - " & ex.Message)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Polling loop on the worker thread. It runs until cancellation is seen or an exception
+    ''' escapes to the outer Catch, which ends the loop.
+    ''' </summary>
+    Private Sub bgImport_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgImport.DoWork
+
+        Dim ds As System.Data.DataSet
+        Dim strDelayTime As String
+        Dim strFilePath As String
+        Dim strFileName As String
+        Dim strImportFile1 As String
+        Dim strImportFile2 As String
+        Dim strImportFile3 As String
+        Dim di As IO.DirectoryInfo
+        Dim diar1 As IO.FileInfo()
+        Dim dra As IO.FileInfo
+        Dim ScanPrinter As New clsBartenderCommand
+        Dim vehid As Guid
+        Dim strARGTVehicleCarrierNo As String
+        Dim strARGTVehicleCarrierName As String
+        Dim strVehicleCode As String
+        Dim strEncodedVehCode As String
+        Dim strARGTVehicleEntryNo As String
+
+        Try
+            m_strLabelFormat = ""
+            strDelayTime = clsAppConfigSettings.ReadSetting("DelayTimer")
+            If String.IsNullOrEmpty(strDelayTime) Then
+                ' The 10000 ms default is written back so later runs read it from configuration.
+                strDelayTime = 10000
+                clsAppConfigSettings.WriteSetting("DelayTimer", strDelayTime)
+            End If
+            strImportFile1 = LCase(clsAppConfigSettings.ReadSetting("TagImportFile1"))
+            strImportFile2 = LCase(clsAppConfigSettings.ReadSetting("TagImportFile2"))
+            strImportFile3 = LCase(clsAppConfigSettings.ReadSetting("VehicleFile"))
+            If String.IsNullOrEmpty(strImportFile3) Then
+                ' A placeholder so an unset vehicle file name matches only names containing "@@@".
+                strImportFile3 = "@@@"
+            End If
+            strFileName = System.IO.Path.GetFileName(m_strSource)
+
+            strFilePath = clsAppConfigSettings.ReadSetting("TagImportPath1")
+            di = New IO.DirectoryInfo(strFilePath)
+            Do
+                System.Threading.Thread.Sleep(CInt(strDelayTime))
+                Application.DoEvents()
+                ' GetFiles returns a snapshot. Each handled file is deleted after import so the
+                ' next pass does not import it again.
+                diar1 = di.GetFiles
+                For Each dra In diar1
+                    'CSV files may arrive with csv extension, but it might also arrive interpreted as .txt files so we have to assume both
+
+                    strFileName = LCase(dra.ToString)
+                    ' Matching is a case-insensitive substring test, checked in this order. A name
+                    ' containing both tag patterns is treated as tag file 1, and tag files take
+                    ' precedence over the vehicle file.
+                    If InStr(strFileName, strImportFile1) > 0 And Not String.IsNullOrEmpty(strImportFile1) Then
+                        '' Print folder 1
+                        System.Threading.Thread.Sleep(CInt(strDelayTime))
+                        m_strSource = strFilePath & "\" & strFileName
+                        ' Collapses the doubled separator from a path set with a trailing
+                        ' backslash, e.g. "C:\Import\" & "\" & "a.csv" gives "C:\Import\a.csv".
+                        m_strSource = Replace(m_strSource, "\\", "\")
+                        ' The name was lowercased above, so extension matching in
+                        ' ValidateImportFile is case-insensitive.
+                        ds = ValidateImportFile(m_strSource)
+                        ' Taken just before the rows are written. GetDataset uses it as the lower
+                        ' bound for tags created by this import.
+                        dtImportDateTime = Now
+                        'Import Tag Only.....
+                        clsDbhTag.Import(ds)
+                        File.Delete(m_strSource)
+                        m_strLabelFormat = "LabelFormat1"
+                        If Not String.IsNullOrEmpty(m_strLabelFormat) Then
+                            PrintLabels(m_strLabelFormat)
+                        End If
+
+                    ElseIf InStr(strFileName, strImportFile2) > 0 And Not String.IsNullOrEmpty(strImportFile2) Then
+                        '' Print folder 2 
+                        System.Threading.Thread.Sleep(CInt(strDelayTime))
+                        m_strSource = strFilePath & "\" & strFileName
+                        m_strSource = Replace(m_strSource, "\\", "\")
+                        ds = ValidateImportFile(m_strSource)
+                        dtImportDateTime = Now
+                        'Import Tag Only.....
+                        clsDbhTag.Import(ds)
+                        File.Delete(m_strSource)
+                        m_strLabelFormat = "LabelFormat2"
+                        '' print labels 
+                        If Not String.IsNullOrEmpty(m_strLabelFormat) Then
+                            PrintLabels(m_strLabelFormat)
+                        End If
+                    ElseIf InStr(strFileName, strImportFile3) > 0 And Not String.IsNullOrEmpty(strImportFile3) Then
+                        '' Vehicle file
+
+                        System.Threading.Thread.Sleep(CInt(strDelayTime))
+                        m_strSource = strFilePath & "\" & strFileName
+                        m_strSource = Replace(m_strSource, "\\", "\")
+                        ' Removes the previous copy of this fixed-path file before the new vehicle
+                        ' file is read, then pauses one second.
+                        If File.Exists("c:\labels\csvVehicles.csv") Then
+                            File.Delete("c:\labels\csvVehicles.csv")
+                            System.Threading.Thread.Sleep(1000)
+                        End If
+                        ds = ValidateImportFile(m_strSource)
+                        ''add record to vehicleTable....
+
+                        ' vehicle data comimg in from ARGT
+                        Using con = New SqlConnection(mdlStart.g_strConnectionString)
+                            con.Open()
+                            ' Columns are read by position: 0 vehicle code, 1 carrier number, 2
+                            ' carrier name, 3 entry number. Every row needs at least four columns.
+                            For rowCount = 0 To ds.Tables(0).Rows.Count - 1
+                                strVehicleCode = ds.Tables(0).Rows(rowCount).Item(0)
+                                strARGTVehicleCarrierNo = ds.Tables(0).Rows(rowCount).Item(1)
+                                strARGTVehicleCarrierName = ds.Tables(0).Rows(rowCount).Item(2)
+                                strARGTVehicleEntryNo = ds.Tables(0).Rows(rowCount).Item(3)
+                                vehid = clsDbxVehicle.GetID(con, strVehicleCode)
+                                ' Comparing a Guid with Nothing tests against Guid.Empty. An empty
+                                ' ID sends the vehicle to the insert branch.
+                                If vehid <> Nothing Then
+                                    ' An existing vehicle is refreshed and marked not printed.
+                                    clsDbxVehicle.Update(con,
+                                    vehid,
+                                    New System.Data.SqlClient.SqlParameter("@VehicleCarrierNo", strARGTVehicleCarrierNo),
+                                    New System.Data.SqlClient.SqlParameter("@VehicleCarrierName", strARGTVehicleCarrierName),
+                                    New System.Data.SqlClient.SqlParameter("@VehicleEntryNo", strARGTVehicleEntryNo),
+                                    New System.Data.SqlClient.SqlParameter("@VehicleIsPrinted", False))
+                                Else
+                                    ' Pads the converted code with zeros and cuts it to exactly 24
+                                    ' characters. A 10-character result gains 14 zeros, and
+                                    ' anything longer than 24 is truncated.
+                                    strEncodedVehCode = Strings.Left(ConvertStringToHexidecimal(strVehicleCode) & "000000000000000000000000", 24)
+
+                                    clsDbxVehicle.Insert(con,
+                                    Now,
+                                    strVehicleCode,
+                                    "",
+                                    strARGTVehicleCarrierNo,
+                                    strARGTVehicleCarrierName,
+                                    strARGTVehicleEntryNo,
+                                    strEncodedVehCode,
+                                    0)
+                                End If
+
+                            Next
+                            con.Close()
+                        End Using
+                        ' Deleted only after every row is written. An exception above leaves the
+                        ' file in place for the next run.
+                        File.Delete(m_strSource)
+                        m_strLabelFormat = "VehicleLabelFormat"
+                        '' print labels 
+                        If Not String.IsNullOrEmpty(m_strLabelFormat) Then
+                            PrintLabels(m_strLabelFormat)
+                        End If
+                    End If
+                    If bgImport.CancellationPending Then
+                        Exit Do
+                    End If
+                Next
+            Loop
+            If bgImport.CancellationPending Then
+                ' Flags the run as cancelled so RunWorkerCompleted disposes the worker instead of
+                ' restarting it.
+                e.Cancel = True
+            End If
+
+        Catch ex As Exception
+            ' Because errors are caught here, e.Error stays Nothing, and the completion handler
+            ' restarts the worker after a failure.
+            Logging("bgImport_DoWork - " & ex.Message)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Error: log only, no restart. Cancelled: dispose. Otherwise the import loop is started again.
+    ''' </summary>
+    Private Sub bgImport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgImport.RunWorkerCompleted
+
+        If e.Error IsNot Nothing Then
+            Logging("bgImport_RunWorkerCompleted - " & e.Error.Message)
+        ElseIf e.Cancelled Then
+            bgImport.Dispose()
+        Else
+            bgImport_Start()
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Chooses the reader by the text after the last dot. Any other extension returns an empty
+    ''' DataSet with no tables.
+    ''' </summary>
+    Private Function ValidateImportFile(ByVal strImportFile As String) As System.Data.DataSet
+
+        Dim myGeneralMethods As New clsGeneralMethods
+        Dim ds As New System.Data.DataSet
+        Dim arrImportFile() As String
+        Dim arrImportFileLenght As Integer
+
+        ' A path without a dot yields one element, so the whole path is compared.
+        arrImportFile = Split(strImportFile, ".")
+        arrImportFileLenght = arrImportFile.Length - 1
+
+        Select Case arrImportFile(arrImportFileLenght)
+            Case "csv"
+                'File type is CSV
+                ds = myGeneralMethods.ConvertcsvToDataset(strImportFile, "Tag", ",")
+
+            Case "txt"
+                'File type is TXT
+                ds = myGeneralMethods.ConvertcsvToDataset(strImportFile, "Tag", ",")
+
+            Case "xls"
+                'file type is XLS - Excel 1997 connection 
+                ds = myGeneralMethods.ReadExcelIntoDataset(strImportFile)
+
+            Case "xlsx"
+                'file type is XLSX - Excel 2007 connection
+                ds = myGeneralMethods.ReadExcelIntoDataset(strImportFile)
+        End Select
+
+        Return ds
+
+    End Function
+
+    ''' <summary>
+    ''' Returns an empty DataSet if the query fails, since the error is only logged.
+    ''' </summary>
+    Private Function GetDataset() As System.Data.DataSet
+
+        Dim ds As New System.Data.DataSet
+        Dim blnReturnLoop As Boolean = True
+        Dim strTagNo As String
+        Dim strTagRFiD As String
+        Dim strGrowerName As String
+        Dim strDateFrom As String
+        Dim strDateTo As String
+
+        Dim queryString As String
+
+        Try
+            strTagNo = "%"
+            strTagRFiD = "%"
+            strGrowerName = "%"
+
+            ' The format drops fractions of a second. Subtracting one second keeps rows from the
+            ' import's own second: an import at 10:00:00.700 gives a lower bound of 09:59:59, so a
+            ' tag created at 10:00:00.200 is included.
+            strDateFrom = Format(dtImportDateTime.AddSeconds(-1), "yyyy-MM-dd HH:mm:ss")
+            ' The upper bound reaches five minutes past the current time.
+            strDateTo = Format(Now.AddMinutes(5), "yyyy-MM-dd HH:mm:ss")
+            queryString = "SELECT TagID, TagTagNo, TagRFiD, TagARGTReferenceNo, TagLocationCode, TagTestModel, TagPaddockNo, TagSeason, TagLotNo, TagLevel, TagSubAreaNo, TagGroupNo, TagBaleNo, " &
+              "TagNoofBales, TagNoofCores, TagTotalCoreWgt, TagNoofBaleTags, TagNoofTestLabels, TagCancelled, TagTestResult, TagTestLinesGenerated, TagDescription, TagInspector, " &
+              "TagScheduledInspectionDate, TagGrowerNo, TagGrowerName, TagPaddockName, TagPrintSequence, TagPrintSet, TagReceipted, TagDateCreated, TagTimeCreated, TagUserCreated, " &
+              "TagGPSMappingRequired, TagGPSMappingCompleted, TagImportedDate " &
+              "FROM hTag " &
+              "WHERE (TagDateCreated BETWEEN CONVERT(DATETIME, @DateFrom, 102) " &
+              "AND CONVERT(DATETIME, @DateTo, 102)) " &
+              "ORDER BY TagTagNo"
+
+            Using con = New SqlConnection(mdlStart.g_strConnectionString)
+                Dim command As New SqlCommand(queryString, con)
+
+                con.Open()
+                With command
+                    .Parameters.AddWithValue("@TagTagNo", strTagNo).Value = strTagNo
+                    .Parameters.AddWithValue("@TagRFiD", strTagRFiD).Value = strTagRFiD
+                    .Parameters.AddWithValue("@TagGrowerName", strGrowerName).Value = strGrowerName
+                    .Parameters.AddWithValue("@DateFrom", strDateFrom)
+                    .Parameters.AddWithValue("@DateTo", strDateTo)
+                End With
+
+                Dim da As New SqlDataAdapter(command)
+                da.Fill(ds, "hTag")
+                con.Close()
+            End Using
+
+        Catch ex As Exception
+            Logging("Print Label GetDataset - " & ex.Message)
+        End Try
+
+        Return ds
+
+    End Function
+
+    ''' <summary>
+    ''' Tag formats print and then upload. The vehicle format prints and returns before any
+    ''' web-service upload.
+    ''' </summary>
+    Private Sub PrintLabels(ByVal strFormat As String)
+
+        Dim x As Integer
+        Dim ds As System.Data.DataSet
+        Dim g_Guid As System.Guid
+        Dim strDefaultDevice As String
+        Dim webservice As New clsWebService
+        Dim strStatusMessage As String = ""
+        Dim strFileFullPathTemplate As String = ""
+        Dim myBarTender As New clsBarTender
+        Dim strSelectedPrinter As String = ""
+        Dim objBartender As New clsBartenderCommand
+        Dim strTagNo As String
+        Dim strRFiDTag As String
+
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Application.DoEvents()
+            ' Pauses one second before the template and printer settings are read.
+            clsGeneralMethods.DelaymSeconds(1000)
+            Application.DoEvents()
+
+            If strFormat = "LabelFormat1" Then
+                strFileFullPathTemplate = clsAppConfigSettings.ReadSetting("LabelFormat1")
+                strSelectedPrinter = clsAppConfigSettings.ReadSetting("LabelPrinter1")
+
+                RetrieveDataForLabels(strFileFullPathTemplate)
+            ElseIf strFormat = "LabelFormat2" Then
+                strFileFullPathTemplate = clsAppConfigSettings.ReadSetting("LabelFormat2")
+                strSelectedPrinter = clsAppConfigSettings.ReadSetting("LabelPrinter2")
+                RetrieveDataForLabels(strFileFullPathTemplate)
+            ElseIf strFormat = "VehicleLabelFormat" Then
+                strFileFullPathTemplate = clsAppConfigSettings.ReadSetting("VehiclesFormat")
+                strSelectedPrinter = clsAppConfigSettings.ReadSetting("VehiclesPrinter")
+
+                ' Passes the format name rather than the template path read above.
+                RetrieveDataForLabels("VehicleLabelFormat")
+                g_strBartenderPath = clsAppConfigSettings.ReadSetting("BartenderPath")
+                ' Checked after the label data is prepared, so that work is still done when the
+                ' path is unset.
+                If String.IsNullOrEmpty(g_strBartenderPath) Then
+                    MessageBox.Show("Set bartender Path.")
+                    ' Exit Sub inside Try still runs the Finally block, so the cursor is restored.
+                    Exit Sub
+                End If
+                objBartender.OpenLabelAndPrint(strFileFullPathTemplate)
+                Exit Sub
+            End If
+            
+
+            g_strBartenderPath = clsAppConfigSettings.ReadSetting("BartenderPath")
+            If String.IsNullOrEmpty(g_strBartenderPath) Then
+                MessageBox.Show("Set bartender Path.")
+                Exit Sub
+            End If
+
+            objBartender.OpenLabelAndPrint(strFileFullPathTemplate)
+
+            ' When the service is unreachable, nothing is sent and no rows are flagged.
+            If webservice.CheckConnection = True Then
+                Application.DoEvents()
+
+
+                strDefaultDevice = clsDbhDevice.GetDefault
+
+                ds = clsDbhTag.UploadToNav
+
+
+                For x = 0 To ds.Tables(0).Rows.Count - 1
+
+                    g_Guid = ds.Tables(0).Rows(x).Item("TagID")
+                    strTagNo = ds.Tables(0).Rows(x).Item("TagTagNo")
+                    strRFiDTag = ds.Tables(0).Rows(x).Item("TagRFiD")
+
+                    ' A row is flagged as sent only when UpdateRFiD returns True. Rows that fail
+                    ' are left unflagged.
+                    If webservice.UpdateRFiD(strTagNo, strRFiDTag, strDefaultDevice, "", strStatusMessage) Then
+                        clsDbhTag.Update(g_Guid, New System.Data.SqlClient.SqlParameter("@TagSentToNav", True))
+                    End If
+
+                Next
+                Application.DoEvents()
+
+            Else
+                Application.DoEvents()
+
+            End If
+
+        Catch ex As Exception
+            Logging("PrintLabels - " & ex.Message)
+
+        Finally
+            ' Runs on every exit path, including the early Exit Sub returns.
+            Cursor.Current = Cursors.Default
+
+        End Try
+
+    End Sub
+
+#End Region
+
+
+End Class
