@@ -554,4 +554,83 @@ Partial Friend NotInheritable Class clsDbhDevice
     Return dtCurr
   End Function
 
+  ''' <summary>
+  ''' Insert a record into the table hDevice
+  ''' </summary>
+  ''' <returns>Returns a new GUID for field [DeviceID].</returns>
+  Friend Shared Function Insert(ByVal strDeviceName As String, ByVal strDeviceIPAddress As String, ByVal intDeviceCode As Integer, ByVal strDeviceMACAddress As String, ByVal strDeviceUserName As String, ByVal strDevicePassword As String, ByVal strDeviceLocation As String, ByVal strDeviceIsIn As String, ByVal dtDeviceCreated As DateTime, ByVal blnDeviceIsActive As Boolean, ByVal blnDeviceIsNew As Boolean, ByVal intDevicePEPortEntry As Integer, ByVal intDevicePEPortExit As Integer) As Guid
+    Dim guidDeviceID As Guid = Guid.NewGuid
+    Try
+      Dim strSQL As String = "INSERT INTO [hDevice] ([DeviceID], [DeviceName], [DeviceIPAddress], [DeviceCode], [DeviceMACAddress], [DeviceUserName], [DevicePassword], [DeviceLocation], [DeviceIsIn], [DeviceCreated], [DeviceIsActive], [DeviceIsNew], [DevicePEPortEntry], [DevicePEPortExit]) " & _
+          "VALUES (@DeviceID, @DeviceName, @DeviceIPAddress, @DeviceCode, @DeviceMACAddress, @DeviceUserName, @DevicePassword, @DeviceLocation, @DeviceIsIn, @DeviceCreated, @DeviceIsActive, @DeviceIsNew, @DevicePEPortEntry, @DevicePEPortExit)"
+      Using scConnection As New SqlConnection(g_strConnectionString)
+        scConnection.Open()
+        Using scCommand As New SqlCommand(strSQL, scConnection)
+          scCommand.Parameters.Add("@DeviceID", SqlDbType.UniqueIdentifier).Value = guidDeviceID
+          scCommand.Parameters.Add("@DeviceName", SqlDbType.NVarChar).Value = strDeviceName
+          scCommand.Parameters.Add("@DeviceIPAddress", SqlDbType.NVarChar).Value = strDeviceIPAddress
+          scCommand.Parameters.Add("@DeviceCode", SqlDbType.Int).Value = intDeviceCode
+          scCommand.Parameters.Add("@DeviceMACAddress", SqlDbType.NVarChar).Value = strDeviceMACAddress
+          scCommand.Parameters.Add("@DeviceUserName", SqlDbType.NVarChar).Value = strDeviceUserName
+          scCommand.Parameters.Add("@DevicePassword", SqlDbType.NVarChar).Value = strDevicePassword
+          scCommand.Parameters.Add("@DeviceLocation", SqlDbType.NVarChar).Value = strDeviceLocation
+          scCommand.Parameters.Add("@DeviceIsIn", SqlDbType.NVarChar).Value = strDeviceIsIn
+          scCommand.Parameters.Add("@DeviceCreated", SqlDbType.DateTime).Value = dtDeviceCreated
+          scCommand.Parameters.Add("@DeviceIsActive", SqlDbType.Bit).Value = blnDeviceIsActive
+          scCommand.Parameters.Add("@DeviceIsNew", SqlDbType.Bit).Value = blnDeviceIsNew
+          scCommand.Parameters.Add("@DevicePEPortEntry", SqlDbType.Int).Value = intDevicePEPortEntry
+          scCommand.Parameters.Add("@DevicePEPortExit", SqlDbType.Int).Value = intDevicePEPortExit
+          scCommand.ExecuteNonQuery()
+        End Using
+      End Using
+    Catch Ex As Threading.ThreadAbortException
+      Throw
+    Catch Ex As Exception
+      Throw New ApplicationException("clsDbhDevice.Insert: Error inserting record to table ""hDevice"": " & Ex.Message, Ex)
+    End Try
+    Return guidDeviceID
+  End Function
+
+  ''' <summary>
+  ''' Retrieve all readers from table hDevice
+  ''' </summary>
+  Friend Shared Function GetDataSet() As DataSet
+    Dim dsCurr As New DataSet
+    dsCurr.Tables.Add(GetDataTable())
+    Return dsCurr
+  End Function
+
+  ''' <summary>
+  ''' Retrieve dataset from table hDevice according to field/value SQL LIKE comparison parameter pairs
+  ''' </summary>
+  ''' <remarks>String values are compared with LIKE, other values with =, as in GetDataRowLike.</remarks>
+  Friend Shared Function GetDataSetLike(ByVal ParamArray aspParams() As SqlParameter) As DataSet
+    Dim dsCurr As New DataSet
+    Dim astrCriteria As New List(Of String)
+    Try
+      For Each paramCurr As SqlParameter In aspParams
+        If TypeOf paramCurr.Value Is String Then
+          astrCriteria.Add("[" & paramCurr.ParameterName.Trim("@"c) & "] LIKE " & paramCurr.ParameterName)
+        Else
+          astrCriteria.Add("[" & paramCurr.ParameterName.Trim("@"c) & "] = " & paramCurr.ParameterName)
+        End If
+      Next
+      Dim strSQL As String = "SELECT * FROM [hDevice]"
+      If astrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(astrCriteria.ToArray, " AND ")
+      Using scConnection As New SqlConnection(g_strConnectionString)
+        Using scCommand As New SqlCommand(strSQL, scConnection)
+          scCommand.Parameters.AddRange(aspParams)
+          Using sdaAdapter As New SqlDataAdapter(scCommand)
+            sdaAdapter.Fill(dsCurr, "hDevice")
+          End Using
+        End Using
+      End Using
+    Catch Ex As Threading.ThreadAbortException
+      Throw
+    Catch Ex As Exception
+      Throw New ApplicationException("clsDbhDevice.GetDataSetLike: Error retrieving data from table ""hDevice"": " & Ex.Message, Ex)
+    End Try
+    Return dsCurr
+  End Function
+
 End Class

@@ -206,4 +206,35 @@ Partial Friend NotInheritable Class clsDbhTag
 
 #End Region
 
+#Region "Update on the caller's connection"
+
+    ''' <summary>
+    ''' Partial update on the caller's open connection: only the columns named by the parameters are
+    ''' written. Each parameter name without its '@' must be the exact column name.
+    ''' </summary>
+    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidTagID As System.Guid, ByVal ParamArray aspParams() As SqlParameter)
+        Const THIS_METHOD As String = "clsDbhTag.Update"
+        Dim strFields As New List(Of String)
+
+        Try
+            For Each pm As SqlParameter In aspParams
+                If Not pm.ParameterName.StartsWith("@") Then
+                    Throw New ApplicationException("Parameter name missing leading '@'. Parameter: " & pm.ParameterName)
+                End If
+                strFields.Add("[" & pm.ParameterName.TrimStart("@"c) & "] = " & pm.ParameterName)
+            Next
+            Using sqlCmd As New SqlCommand("UPDATE [hTag] SET " & String.Join(", ", strFields.ToArray()) & " WHERE [TagID] = @TagID", scConnection)
+                sqlCmd.Parameters.Add("@TagID", SqlDbType.UniqueIdentifier).Value = guidTagID
+                sqlCmd.Parameters.AddRange(aspParams)
+                sqlCmd.ExecuteNonQuery()
+            End Using
+        Catch exThreadAbort As System.Threading.ThreadAbortException
+            Throw
+        Catch ex As Exception
+            Throw New ApplicationException(THIS_METHOD & ": Error updating record in table ""hTag"": " & ex.Message, ex)
+        End Try
+    End Sub
+
+#End Region
+
 End Class

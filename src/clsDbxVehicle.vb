@@ -530,4 +530,69 @@ Partial Friend NotInheritable Class clsDbxVehicle
         End Try
     End Sub
 
+    ''' <summary>True when a vehicle's [VehicleRFiDConverted] is the tag.</summary>
+    Friend Shared Function CheckRFiDTag(ByVal scConnection As SqlConnection, ByVal strVehicleRFiDConverted As String) As Boolean
+        Using scCommand As New SqlCommand("SELECT COUNT(*) FROM [xVehicle] WHERE [VehicleRFiDConverted] = @VehicleRFiDConverted", scConnection)
+            scCommand.Parameters.Add("@VehicleRFiDConverted", SqlDbType.NVarChar).Value = strVehicleRFiDConverted
+            Return CInt(scCommand.ExecuteScalar()) > 0
+        End Using
+    End Function
+
+    ''' <summary>The [VehicleID] of the vehicle with the registration, Guid.Empty when none.</summary>
+    Friend Shared Function GetID(ByVal scConnection As SqlConnection, ByVal strVehicleRego As String) As Guid
+        Dim guidVehicleID As Guid
+        Using scCommand As New SqlCommand("SELECT [VehicleID] FROM [xVehicle] WHERE [VehicleRego] = @VehicleRego", scConnection)
+            scCommand.Parameters.Add("@VehicleRego", SqlDbType.NVarChar).Value = strVehicleRego
+            Using sdrData As SqlDataReader = scCommand.ExecuteReader
+                While sdrData.Read
+                    guidVehicleID = CType(sdrData(0), Guid)
+                End While
+            End Using
+        End Using
+        Return guidVehicleID
+    End Function
+
+    ''' <summary>
+    ''' Partial update on the caller's connection: each parameter name without its '@' is the column to set.
+    ''' </summary>
+    Friend Shared Sub Update(ByVal scConnection As SqlConnection, ByVal guidVehicleID As Guid, ByVal ParamArray aspParams() As SqlParameter)
+        Dim strFields As New List(Of String)
+        Try
+            For Each pm As SqlParameter In aspParams
+                strFields.Add("[" & pm.ParameterName.TrimStart("@"c) & "] = " & pm.ParameterName)
+            Next
+            Using scCommand As New SqlCommand("UPDATE [xVehicle] SET " & String.Join(", ", strFields.ToArray()) & " WHERE [VehicleID] = @VehicleID", scConnection)
+                scCommand.Parameters.Add("@VehicleID", SqlDbType.UniqueIdentifier).Value = guidVehicleID
+                scCommand.Parameters.AddRange(aspParams)
+                scCommand.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbxVehicle.Update: Error updating record in table ""xVehicle"": " & ex.Message, ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The xVehicle rows matching the parameters on the caller's connection: String values with LIKE, others with =.
+    ''' </summary>
+    Friend Shared Function GetDataSetLike(ByVal scConnection As SqlConnection, ByVal ParamArray aspParams() As SqlParameter) As DataSet
+        Dim dsVehicle As New DataSet
+        Dim astrCriteria As New List(Of String)
+        Try
+            For Each pm As SqlParameter In aspParams
+                astrCriteria.Add("[" & pm.ParameterName.TrimStart("@"c) & "] " & If(TypeOf pm.Value Is String, "LIKE ", "= ") & pm.ParameterName)
+            Next
+            Dim strSQL As String = "SELECT * FROM [xVehicle]"
+            If astrCriteria.Count > 0 Then strSQL &= " WHERE " & Join(astrCriteria.ToArray, " AND ")
+            Using scCommand As New SqlCommand(strSQL, scConnection)
+                scCommand.Parameters.AddRange(aspParams)
+                Using sdaData As New SqlDataAdapter(scCommand)
+                    sdaData.Fill(dsVehicle, "xVehicle")
+                End Using
+            End Using
+        Catch ex As Exception
+            Throw New ApplicationException("clsDbxVehicle.GetDataSetLike: Error retrieving data from table ""xVehicle"": " & ex.Message, ex)
+        End Try
+        Return dsVehicle
+    End Function
+
 End Class

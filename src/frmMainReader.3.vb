@@ -4,7 +4,6 @@ Imports Infragistics.Win
 Imports nsAlienRFID2
 
 Imports System.Data.SqlClient
-Imports System.Drawing.SystemIcons
 Imports System.ComponentModel
 Imports System.IO.Ports
 

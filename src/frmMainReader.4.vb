@@ -579,11 +579,12 @@ Look:
             m_strLabelFormat = ""
 
             ' DelayTimer, the import path and both file patterns are read once when the worker
-            ' starts. Changing them in the app settings has no effect until the worker runs again.
-            strDelayTimer = clsAppConfigSettings.ReadSetting("DelayTimer")
+            ' starts. Changing them in the settings has no effect until the worker runs again.
+            ' The Delay Timer menu saves seconds; the sleeps below take milliseconds.
+            strDelayTimer = clsDbhConfiguration.GetValue("DelayTimer")
+            If Not String.IsNullOrEmpty(strDelayTimer) Then strDelayTimer = CInt(strDelayTimer) * 1000
             If String.IsNullOrEmpty(strDelayTimer) = True Then
-                ' When DelayTimer is missing, 10000 ms is both used and written back, so later
-                ' runs read the same value.
+                ' With nothing saved by the menu, the worker waits its 10000 ms default.
                 strDelayTimer = 10000
                 clsAppConfigSettings.WriteSetting("DelayTimer", strDelayTimer)
             End If
@@ -605,7 +606,7 @@ Look:
                 Dim fiFile As IO.FileInfo
 
                 For Each fiFile In aryFiles
-                    strFileName = fiFile.ToString
+                    strFileName = fiFile.Name
 
                     ' InStr > 0 means the file name only has to contain the configured pattern.
                     ' Pattern 1 is tested first, so a name containing both patterns is printed
@@ -615,7 +616,7 @@ Look:
                         ' so with the default a file is handled at least 20 seconds after the scan
                         ' begins.
                         System.Threading.Thread.Sleep(strDelayTimer)
-                        m_strSource = strTagImportPath1 + "\" + strFileName
+                        m_strSource = IO.Path.Combine(strTagImportPath1, strFileName)
                         ' Joining adds a separator even when the configured path already ends in
                         ' one; this collapses the pair, e.g. "C:\In\" + "\" + "a.txt" gives
                         ' "C:\In\\a.txt", which becomes "C:\In\a.txt".
@@ -638,7 +639,7 @@ Look:
                         End If
                     ElseIf InStr(strFileName, strTagImportFile2) > 0 Then
                         System.Threading.Thread.Sleep(strDelayTimer)
-                        m_strSource = strTagImportPath1 + "\" + strFileName
+                        m_strSource = IO.Path.Combine(strTagImportPath1, strFileName)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         dtData = ValidateImportFile(m_strSource)
 

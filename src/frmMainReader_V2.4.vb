@@ -234,9 +234,11 @@ RevalidateInput:
 
         Try
             m_strLabelFormat = ""
-            strDelayTime = clsAppConfigSettings.ReadSetting("DelayTimer")
+            ' The Delay Timer menu saves seconds; the sleeps below take milliseconds.
+            strDelayTime = clsDbhConfiguration.GetValue("DelayTimer")
+            If Not String.IsNullOrEmpty(strDelayTime) Then strDelayTime = CInt(strDelayTime) * 1000
             If String.IsNullOrEmpty(strDelayTime) Then
-                ' The 10000 ms default is written back so later runs read it from configuration.
+                ' With nothing saved by the menu, the worker waits its 10000 ms default.
                 strDelayTime = 10000
                 clsAppConfigSettings.WriteSetting("DelayTimer", strDelayTime)
             End If
@@ -260,14 +262,14 @@ RevalidateInput:
                 For Each dra In diar1
                     'CSV files may arrive with csv extension, but it might also arrive interpreted as .txt files so we have to assume both
 
-                    strFileName = LCase(dra.ToString)
+                    strFileName = LCase(dra.Name)
                     ' Matching is a case-insensitive substring test, checked in this order. A name
                     ' containing both tag patterns is treated as tag file 1, and tag files take
                     ' precedence over the vehicle file.
                     If InStr(strFileName, strImportFile1) > 0 And Not String.IsNullOrEmpty(strImportFile1) Then
                         '' Print folder 1
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = strFilePath & "\" & strFileName
+                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
                         ' Collapses the doubled separator from a path set with a trailing
                         ' backslash, e.g. "C:\Import\" & "\" & "a.csv" gives "C:\Import\a.csv".
                         m_strSource = Replace(m_strSource, "\\", "\")
@@ -288,7 +290,7 @@ RevalidateInput:
                     ElseIf InStr(strFileName, strImportFile2) > 0 And Not String.IsNullOrEmpty(strImportFile2) Then
                         '' Print folder 2 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = strFilePath & "\" & strFileName
+                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ds = ValidateImportFile(m_strSource)
                         dtImportDateTime = Now
@@ -304,7 +306,7 @@ RevalidateInput:
                         '' Vehicle file
 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = strFilePath & "\" & strFileName
+                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ' Removes the previous copy of this fixed-path file before the new vehicle
                         ' file is read, then pauses one second.

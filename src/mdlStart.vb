@@ -244,6 +244,13 @@ Module mdlStart
             Else
 
                 g_strConnectionString = clsAppConfigSettings.ReadSetting("ConnectionString")
+                ' Edition, database name, scripts and files that the database set-up uses.
+                gStrSoftwareVersion = clsAppConfigSettings.ReadSetting("SoftwareVersion")
+                gStrDatabaseName = clsAppConfigSettings.ReadSetting("DatabaseName")
+                gStrCreateDBFilePath = clsAppConfigSettings.ReadSetting("CreateDBFilePath")
+                gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
+                gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
+                gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
                 ' FirstRun stays "1" whenever the connection fails, which sends CheckFirstTimeRun
                 ' down its first-run branch.
                 g_strFirstTimeRun = "1"

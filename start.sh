@@ -1,0 +1,12 @@
+#!/bin/bash
+# Builds everything, then starts the program from its build folder with the stand-ins started, their data
+# in run/ (in a network namespace with loopback only: see stubs/with-standins.sh), under the current display,
+# or Xvfb when there is none. The stand-ins stop with the program.
+set -e
+cd "$(dirname "$0")"
+dotnet build ZalbeLio.sln
+mkdir -p src/bin/Debug/net48/Import src/bin/Debug/net48/Labels
+unshare -n stubs/with-standins.sh run bash -c '
+    cd src/bin/Debug/net48
+    if [ -n "$DISPLAY" ]; then MONO_IOMAP=all mono ZalbeLio.exe
+    else MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono ZalbeLio.exe; fi'

@@ -1,0 +1,128 @@
+''' <summary>Database set-up, schema update and the reader screen's workers, as Sub Main joins them.</summary>
+Public Class StartUpTests
+
+    ''' <summary>The set-up values Sub Main reads before it tries the database.</summary>
+    Private Shared Sub ReadSetUpSettings()
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        gStrSoftwareVersion = clsAppConfigSettings.ReadSetting("SoftwareVersion")
+        gStrDatabaseName = clsAppConfigSettings.ReadSetting("DatabaseName")
+        gStrCreateDBFilePath = clsAppConfigSettings.ReadSetting("CreateDBFilePath")
+        gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
+        gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
+        gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
+        ' Both editions create the database the script names; start each test without it.
+        SqlConnection.ClearAllPools()
+        File.Delete(Path.Combine(RunFolder, "sql", gStrDatabaseName & ".db"))
+    End Sub
+
+    <Fact>
+    Public Sub SingleEdition_CreatesTheDatabaseOnTheNamedInstance()
+        ReadSetUpSettings()
+        Dim strErr As String = "", strConnection As String = ""
+        Assert.False(clsGeneralMethods.ConnectToDatabase("Data Source=" & Environment.MachineName & "\CYROFEN;Initial Catalog=" & gStrDatabaseName & ";User ID=sa;Password=x"))
+        Assert.True(CreateDatabaseForSingle(strErr), strErr)
+        Assert.True(CreateTablesForSingle(strErr, strConnection), strErr)
+        Assert.StartsWith("Data Source=" & Environment.MachineName & "\CYROFEN;Initial Catalog=ZalbeLio;", strConnection)
+        Assert.True(clsGeneralMethods.ConnectToDatabase(strConnection))
+        Assert.False(CreateDatabaseForSingle(strErr))
+        Assert.Contains("ZalbeLio", strErr)
+    End Sub
+
+    <Fact>
+    Public Sub EnterpriseEdition_CreatesTheDatabaseOnTheGivenServer()
+        ReadSetUpSettings()
+        Dim strErr As String = "", strConnection As String = ""
+        Assert.True(CreateDatabaseForEnterprise(strErr, Server, "ZalbeLio", "sa", "x"), strErr)
+        Assert.True(CreateTablesForEnterprise(strErr, strConnection, Server, "ZalbeLio", "sa", "x"), strErr)
+        g_strConnectionString = strConnection
+        Assert.Equal(0, Query("SELECT COUNT(*) FROM hTag")(0)(0))
+        Assert.False(CreateTablesForEnterprise(strErr, strConnection, Server, "NoSuchDatabase", "sa", "x"))
+    End Sub
+
+    <Fact>
+    Public Sub SchemaUpdate_AddsTheNewTablesAndColumnsOnce()
+        ReadSetUpSettings()
+        Dim strErr As String = "", strConnection As String = ""
+        Assert.True(CreateDatabaseForEnterprise(strErr, Server, "ZalbeLio", "sa", "x"), strErr)
+        Assert.True(CreateTablesForEnterprise(strErr, strConnection, Server, "ZalbeLio", "sa", "x"), strErr)
+        g_strConnectionString = strConnection
+        Dim fnColumns As Func(Of String, String()) = Function(t) SQLHelper.ExecuteDataSet(g_strConnectionString, CommandType.Text, "SELECT * FROM " & t).Tables(0).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToArray
+        Assert.DoesNotContain("BufferIsSent", fnColumns("hBuffer"))
+
+        SchemaUpdate()
+        Assert.Equal({"BufferIsSent", "BufferSentDateTime"}, fnColumns("hBuffer").Skip(fnColumns("hBuffer").Length - 2))
+        Assert.Equal({"LoggingID", "LoggingDate", "LoggingMessage"}, fnColumns("xLogging"))
+        Assert.Equal({"VehicleID", "VehicleDate", "VehicleRego", "VehicleDriver", "VehicleCarrierNo", "VehicleCarrierName", "VehicleEntryNo", "VehicleRFiDConverted", "VehicleIsPrinted"}, fnColumns("xVehicle"))
+        Dim strVersion As String = clsDbhConfiguration.GetValue("Database Version")
+        Assert.Equal(Replace(FileVersionInfo.GetVersionInfo(GetType(mdlStart).Assembly.Location).ProductVersion, ".", ""), strVersion)
+
+        Dim strBefore As String = String.Join(",", {"hBuffer", "xLogging", "xVehicle"}.SelectMany(fnColumns))
+        SchemaUpdate()
+        Assert.Equal(strBefore, String.Join(",", {"hBuffer", "xLogging", "xVehicle"}.SelectMany(fnColumns)))
+        Assert.Equal(1, Query("SELECT COUNT(*) FROM hConfiguration WHERE ConfigurationKey = 'Database Version'")(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ReaderScreen_BuffersTheReadersTagsAndUploadsThem()
+        NewDatabase()
+        Dim strTags() As String = {"E200 3411 B802 0113 0000 " & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper, "E200 3411 B802 0113 0001 " & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper}
+        Dim strRFiDs() As String = strTags.Select(Function(t) t.Replace(" ", "")).ToArray
+        clsDbhDevice.Insert("Reader One", "127.0.0.1", 1, "00-00-00-00-00-00-00", "alien", "password", "", "I", Now, True, True, 0, 0)
+        ' The import worker keeps polling after the form closes: an hour's delay keeps it out of later tests.
+        clsDbhConfiguration.Insert("DelayTimer", "3600", " Delay Timer in seconds - import file to copy.")
+        ImportTags("T60", "T61")
+        clsDbhTag.Update(clsDbhTag.GetID(Open(), "T60"), New SqlParameter("@TagRFiD", strRFiDs(0)))
+        clsDbhTag.Update(clsDbhTag.GetID(Open(), "T61"), New SqlParameter("@TagRFiD", strRFiDs(1)))
+        Dim strTagFile As String = Path.Combine(RunFolder, "reader1.txt")
+        File.WriteAllLines(strTagFile, strTags)
+        Try
+            Using frm As New frmMainReader_V2
+                frm.Show()
+                Assert.True(WaitFor(Function() CInt(Query("SELECT COUNT(*) FROM hBuffer")(0)(0)) >= 2, 30))
+                File.WriteAllText(strTagFile, "")
+                ' The upload worker waits a minute between passes; restart it as the menus do.
+                CallPrivate(frm, "bg_WebService_Stop")
+                WaitFor(Function() Not CBool(frm.GetType().GetField("m_blnExitWebService", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)), 30)
+                CallPrivate(frm, "bg_WebService_Start")
+                Assert.True(WaitFor(Function() CInt(Query("SELECT COUNT(*) FROM hBuffer WHERE BufferIsSent = 0")(0)(0)) = 0, 60))
+                frm.Close()
+            End Using
+        Finally
+            File.WriteAllText(strTagFile, "")
+        End Try
+
+        Dim rows As DataRowCollection = Query("SELECT BufferRFID, BufferBatch, BufferDirection, BufferReaderName FROM hBuffer ORDER BY BufferRFID")
+        Assert.Equal(strRFiDs, rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).Distinct)
+        Assert.Matches("^\d{12}$", CStr(rows(0)(1)))
+        Assert.Equal({"I", "Reader One"}, {CStr(rows(0)(2)), CStr(rows(0)(3))})
+        Dim dicSent As Dictionary(Of String, String) = SentBaleTags().Last(Function(t) t("RFIDNo") = strRFiDs(0))
+        Assert.Equal({"T60", "1", "Reader One", CStr(rows(0)(1))}, {dicSent("TagNo"), dicSent("Direction"), dicSent("DeviceCode"), dicSent("BatchID")})
+    End Sub
+
+    <Fact>
+    Public Sub ImportFolder_TagFileIsImportedLabelledAndRemoved()
+        NewDatabase()
+        clsDbhConfiguration.Insert("DelayTimer", "1", " Delay Timer in seconds - import file to copy.")
+        Dim strImport As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, clsAppConfigSettings.ReadSetting("TagImportPath1"))
+        Dim strPrinted As String = Path.Combine("Labels", "Printed")
+        If Directory.Exists(strPrinted) Then Directory.Delete(strPrinted, True)
+        Directory.CreateDirectory(strImport)
+        Dim strFile As String = Path.Combine(strImport, "import.xlsx")
+        File.Delete(strFile)
+        LabelCsvTests.WriteXlsx(strFile, TagFile("T70", "T71").Tables(0))
+
+        Using frm As New frmMainReader_V2
+            frm.Show()
+            Assert.True(WaitFor(Function() Directory.Exists(strPrinted) AndAlso Directory.GetFiles(strPrinted).Length > 0, 60))
+            frm.Close()
+        End Using
+
+        Assert.False(File.Exists(strFile))
+        Dim rows As DataRowCollection = Query("SELECT TagTagNo, TagRFiD FROM hTag ORDER BY TagTagNo")
+        Assert.Equal({"T70", "T71"}, rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Dim strLabels() As String = File.ReadAllLines(Directory.GetFiles(strPrinted).Single)
+        Assert.Equal(2, strLabels.Length)
+        Assert.Contains(CStr(rows(1)(1)), strLabels(1))
+    End Sub
+
+End Class
