@@ -5,6 +5,8 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build ZalbeLio.sln
+# The program reads and writes dates day-first, as in its home culture (en-AU).
+export LANG=en_AU.UTF-8
 mkdir -p src/bin/Debug/net48/Import src/bin/Debug/net48/Labels
 unshare -n stubs/with-standins.sh run bash -c '
     cd src/bin/Debug/net48

@@ -74,10 +74,12 @@ Public Class StartUpTests
         clsDbhTag.Update(clsDbhTag.GetID(Open(), "T60"), New SqlParameter("@TagRFiD", strRFiDs(0)))
         clsDbhTag.Update(clsDbhTag.GetID(Open(), "T61"), New SqlParameter("@TagRFiD", strRFiDs(1)))
         Dim strTagFile As String = Path.Combine(RunFolder, "reader1.txt")
-        File.WriteAllLines(strTagFile, strTags)
         Try
             Using frm As New frmMainReader_V2
                 frm.Show()
+                ' A pass without tags first, so that the batch is running when the tags come.
+                WaitFor(Function() False, 3)
+                File.WriteAllLines(strTagFile, strTags)
                 Assert.True(WaitFor(Function() CInt(Query("SELECT COUNT(*) FROM hBuffer")(0)(0)) >= 2, 30))
                 File.WriteAllText(strTagFile, "")
                 ' The upload worker waits a minute between passes; restart it as the menus do.
