@@ -23,6 +23,20 @@ Module mdlStart
 
     Public g_strBartenderPath As String
 
+    ''' <summary>
+    ''' Edition, database name, scripts and files that the database set-up uses.
+    ''' </summary>
+    Private Sub GetDatabaseSetUpSettings()
+
+        gStrSoftwareVersion = clsAppConfigSettings.ReadSetting("SoftwareVersion")
+        gStrDatabaseName = clsAppConfigSettings.ReadSetting("DatabaseName")
+        gStrCreateDBFilePath = clsAppConfigSettings.ReadSetting("CreateDBFilePath")
+        gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
+        gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
+        gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
+
+    End Sub
+
     Private Sub GetApplicationSettings()
 
         g_strDebug = clsAppConfigSettings.ReadSetting("Debug")
@@ -244,13 +258,7 @@ Module mdlStart
             Else
 
                 g_strConnectionString = clsAppConfigSettings.ReadSetting("ConnectionString")
-                ' Edition, database name, scripts and files that the database set-up uses.
-                gStrSoftwareVersion = clsAppConfigSettings.ReadSetting("SoftwareVersion")
-                gStrDatabaseName = clsAppConfigSettings.ReadSetting("DatabaseName")
-                gStrCreateDBFilePath = clsAppConfigSettings.ReadSetting("CreateDBFilePath")
-                gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
-                gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
-                gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
+                GetDatabaseSetUpSettings()
                 ' FirstRun stays "1" whenever the connection fails, which sends CheckFirstTimeRun
                 ' down its first-run branch.
                 g_strFirstTimeRun = "1"

@@ -4,12 +4,7 @@ Public Class StartUpTests
     ''' <summary>The set-up values Sub Main reads before it tries the database.</summary>
     Private Shared Sub ReadSetUpSettings()
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-        gStrSoftwareVersion = clsAppConfigSettings.ReadSetting("SoftwareVersion")
-        gStrDatabaseName = clsAppConfigSettings.ReadSetting("DatabaseName")
-        gStrCreateDBFilePath = clsAppConfigSettings.ReadSetting("CreateDBFilePath")
-        gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
-        gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
-        gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
+        GetType(mdlStart).GetMethod("GetDatabaseSetUpSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
         ' Both editions create the database the script names; start each test without it.
         SqlConnection.ClearAllPools()
         File.Delete(Path.Combine(RunFolder, "sql", gStrDatabaseName & ".db"))
