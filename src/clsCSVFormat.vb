@@ -31,7 +31,7 @@ Public Class clsCSVFormat
                 If File.Exists(strFilePath) Then
                     File.Delete(strFilePath)
                     Threading.Thread.Sleep(1000)
-                    Windows.Forms.Application.DoEvents()
+                    If Not Threading.Thread.CurrentThread.IsThreadPoolThread Then Windows.Forms.Application.DoEvents()
                 Else
                     Exit Do
                 End If

@@ -43,11 +43,14 @@ Public Class clsGeneralMethods
         Return Path.Combine(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), strFolderName), Path.GetFileName(clsAppConfigSettings.ConfigFilePath))
     End Function
 
-    ''' <summary>Waits the number of milliseconds while the UI keeps handling its messages.</summary>
+    ''' <summary>
+    ''' Waits the number of milliseconds. On the UI thread the UI keeps handling its messages; a
+    ''' worker (thread-pool) thread only sleeps, as it has no messages of its own.
+    ''' </summary>
     Public Shared Sub DelaymSeconds(ByVal intMilliSeconds As Integer)
         Dim swDelay As Stopwatch = Stopwatch.StartNew
         While swDelay.ElapsedMilliseconds < intMilliSeconds
-            Application.DoEvents()
+            If Not Threading.Thread.CurrentThread.IsThreadPoolThread Then Application.DoEvents()
             Threading.Thread.Sleep(10)
         End While
     End Sub

@@ -23,9 +23,9 @@ Partial Public Class frmMainReader_V2
     Private Sub bg_ARGTSync_Start()
 
         Try
-            ' 10800000 ms is 3 hours. The timer stays off while a sync runs and is switched back
-            ' on only after a sync completes without error or cancel.
-            m_tmrARGTSync.Interval = 10800000
+            ' m_intSyncARGTTimer is in hours (3 when none is saved). The timer stays off while a
+            ' sync runs and is switched back on only after a sync completes without error or cancel.
+            m_tmrARGTSync.Interval = m_intSyncARGTTimer * 3600000
             m_tmrARGTSync.Enabled = False
 
             bg_ARGTSync = New System.ComponentModel.BackgroundWorker
@@ -256,7 +256,7 @@ Partial Public Class frmMainReader_V2
                 lngTicksToSleep = 60000
 
                 Do While (lngTickCount + lngTicksToSleep) > System.Environment.TickCount
-                    Application.DoEvents()
+                    Threading.Thread.Sleep(100)
                     If bg_WebService.CancellationPending Then
                         Exit Do
                     End If
@@ -488,7 +488,6 @@ Partial Public Class frmMainReader_V2
                 End If
 
                 Threading.Thread.Sleep(100)
-                Application.DoEvents()
 
                 If Me.bg_ReadRFiD1.CancellationPending Then
                     m_blnExitRF1 = True

@@ -169,7 +169,6 @@ Partial Public Class frmMainReader_V2
 
 
                 System.Threading.Thread.Sleep(100)
-                Application.DoEvents()
 
                 If bg_ReadRFiD2.CancellationPending = True Then
                     m_blnExitRF2 = True
@@ -319,7 +318,7 @@ Partial Public Class frmMainReader_V2
                 End If
             Else
                 If intDeviceCode = 2 Then
-                    lblDeviceName2a.Text = dsReader.Tables(0).Rows(0)("DeviceName")
+                    lblDeviceName2.Text = dsReader.Tables(0).Rows(0)("DeviceName")
 
                     If blnAnt0 = True Then
                         lblAnt02.Text = "Ant 0 - Connected"

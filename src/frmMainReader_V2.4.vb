@@ -255,7 +255,6 @@ RevalidateInput:
             di = New IO.DirectoryInfo(strFilePath)
             Do
                 System.Threading.Thread.Sleep(CInt(strDelayTime))
-                Application.DoEvents()
                 ' GetFiles returns a snapshot. Each handled file is deleted after import so the
                 ' next pass does not import it again.
                 diar1 = di.GetFiles
@@ -269,12 +268,12 @@ RevalidateInput:
                     If InStr(strFileName, strImportFile1) > 0 And Not String.IsNullOrEmpty(strImportFile1) Then
                         '' Print folder 1
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
+                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
                         ' Collapses the doubled separator from a path set with a trailing
                         ' backslash, e.g. "C:\Import\" & "\" & "a.csv" gives "C:\Import\a.csv".
                         m_strSource = Replace(m_strSource, "\\", "\")
-                        ' The name was lowercased above, so extension matching in
-                        ' ValidateImportFile is case-insensitive.
+                        ' The path keeps the file's real name, so that File.Delete finds it;
+                        ' ValidateImportFile matches its extension case-insensitively.
                         ds = ValidateImportFile(m_strSource)
                         ' Taken just before the rows are written. GetDataset uses it as the lower
                         ' bound for tags created by this import.
@@ -290,7 +289,7 @@ RevalidateInput:
                     ElseIf InStr(strFileName, strImportFile2) > 0 And Not String.IsNullOrEmpty(strImportFile2) Then
                         '' Print folder 2 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
+                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ds = ValidateImportFile(m_strSource)
                         dtImportDateTime = Now
@@ -306,7 +305,7 @@ RevalidateInput:
                         '' Vehicle file
 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, strFileName)
+                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ' Removes the previous copy of this fixed-path file before the new vehicle
                         ' file is read, then pauses one second.
@@ -416,7 +415,7 @@ RevalidateInput:
         arrImportFile = Split(strImportFile, ".")
         arrImportFileLenght = arrImportFile.Length - 1
 
-        Select Case arrImportFile(arrImportFileLenght)
+        Select Case LCase(arrImportFile(arrImportFileLenght))
             Case "csv"
                 'File type is CSV
                 ds = myGeneralMethods.ConvertcsvToDataset(strImportFile, "Tag", ",")
@@ -519,10 +518,8 @@ RevalidateInput:
 
         Try
             Cursor.Current = Cursors.WaitCursor
-            Application.DoEvents()
             ' Pauses one second before the template and printer settings are read.
             clsGeneralMethods.DelaymSeconds(1000)
-            Application.DoEvents()
 
             If strFormat = "LabelFormat1" Then
                 strFileFullPathTemplate = clsAppConfigSettings.ReadSetting("LabelFormat1")
@@ -562,7 +559,6 @@ RevalidateInput:
 
             ' When the service is unreachable, nothing is sent and no rows are flagged.
             If webservice.CheckConnection = True Then
-                Application.DoEvents()
 
 
                 strDefaultDevice = clsDbhDevice.GetDefault
@@ -583,10 +579,6 @@ RevalidateInput:
                     End If
 
                 Next
-                Application.DoEvents()
-
-            Else
-                Application.DoEvents()
 
             End If
 

@@ -53,12 +53,15 @@ Module mdlStart
 
         Dim pDempColl() As Process = Process.GetProcesses()
         For Each pCurrentProc As Process In pDempColl
-            'Get the process name...
-            If (pCurrentProc.ProcessName = Process.GetCurrentProcess().ProcessName) And _
-                              (pCurrentProc.Id <> Process.GetCurrentProcess().Id) Then
-                blnFound = True
-                Exit For
-            End If
+            'Get the process name; a process that has ended since the list was taken is skipped...
+            Try
+                If (pCurrentProc.ProcessName = Process.GetCurrentProcess().ProcessName) And _
+                                  (pCurrentProc.Id <> Process.GetCurrentProcess().Id) Then
+                    blnFound = True
+                    Exit For
+                End If
+            Catch ex As InvalidOperationException
+            End Try
 
         Next
 

@@ -234,6 +234,9 @@ Module mdlStartUpCheckFirstTimeRun
                 strSQL = strSQL.Replace("GO", vbNewLine)
                 strSQL = strSQL.Replace(g_strPresetDBFilePath, gStrDBFilePath)
                 strSQL = strSQL.Replace(g_strPresetDBLogPath, gStrDBLogPath)
+                ' The script creates gStrDatabaseName: the name typed takes its place, in the
+                ' logical and physical file names too.
+                strSQL = strSQL.Replace(gStrDatabaseName, strDBName)
 
                 SQLHelper.ExecuteNonQuery(strSQLCheck, CommandType.Text, strSQL)
 

@@ -27,8 +27,9 @@ Public Class StartUpTests
     Public Sub EnterpriseEdition_CreatesTheDatabaseOnTheGivenServer()
         ReadSetUpSettings()
         Dim strErr As String = "", strConnection As String = ""
-        Assert.True(CreateDatabaseForEnterprise(strErr, Server, "ZalbeLio", "sa", "x"), strErr)
-        Assert.True(CreateTablesForEnterprise(strErr, strConnection, Server, "ZalbeLio", "sa", "x"), strErr)
+        ' The database is the one typed, not the one the script names.
+        Assert.True(CreateDatabaseForEnterprise(strErr, Server, "HayBales2", "sa", "x"), strErr)
+        Assert.True(CreateTablesForEnterprise(strErr, strConnection, Server, "HayBales2", "sa", "x"), strErr)
         g_strConnectionString = strConnection
         Assert.Equal(0, Query("SELECT COUNT(*) FROM hTag")(0)(0))
         Assert.False(CreateTablesForEnterprise(strErr, strConnection, Server, "NoSuchDatabase", "sa", "x"))
@@ -97,6 +98,21 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
+    Public Sub ReaderScreen_ShowsReaderTwoBesideItsAntennasAndSyncsEverySavedHour()
+        NewDatabase()
+        clsDbhDevice.Insert("Reader Two", "127.0.0.2", 2, "00-00-00-00-00-00-00", "alien", "password", "", "O", Now, True, True, 0, 0)
+        clsDbhConfiguration.Insert("SyncARGTTimer", "1", "Sync ARGT Timer - in number of hours")
+        clsDbhConfiguration.Insert("DelayTimer", "3600", " Delay Timer in seconds - import file to copy.")
+        Using frm As New frmMainReader_V2
+            frm.Show()
+            Assert.Equal("Reader Two", frm.lblDeviceName2.Text)
+            Dim tmrSync As Timer = frm.GetType().GetProperty("m_tmrARGTSync", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+            Assert.Equal(3600000, tmrSync.Interval)
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportFolder_TagFileIsImportedLabelledAndRemoved()
         NewDatabase()
         clsDbhConfiguration.Insert("DelayTimer", "1", " Delay Timer in seconds - import file to copy.")
@@ -104,7 +120,8 @@ Public Class StartUpTests
         Dim strPrinted As String = Path.Combine("Labels", "Printed")
         If Directory.Exists(strPrinted) Then Directory.Delete(strPrinted, True)
         Directory.CreateDirectory(strImport)
-        Dim strFile As String = Path.Combine(strImport, "import.xlsx")
+        ' A name in capitals: the file is still removed after its import.
+        Dim strFile As String = Path.Combine(strImport, "Import.XLSX")
         File.Delete(strFile)
         LabelCsvTests.WriteXlsx(strFile, TagFile("T70", "T71").Tables(0))
 
