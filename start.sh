@@ -8,7 +8,9 @@ dotnet build ZalbeLio.sln
 # The program reads and writes dates day-first, as in its home culture (en-AU).
 export LANG=en_AU.UTF-8
 mkdir -p src/bin/Debug/net48/Import src/bin/Debug/net48/Labels
+# A restart (Application.Restart) starts the new copy as "mono <full path of ZalbeLio.exe>": it is waited for too.
 unshare -n stubs/with-standins.sh run bash -c '
     cd src/bin/Debug/net48
-    if [ -n "$DISPLAY" ]; then MONO_IOMAP=all mono ZalbeLio.exe
-    else MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono ZalbeLio.exe; fi'
+    run="MONO_IOMAP=all mono ZalbeLio.exe; while pgrep -f \"mon[o] $PWD/ZalbeLio.exe\" >/dev/null; do sleep 1; done"
+    if [ -n "$DISPLAY" ]; then bash -c "$run"
+    else xvfb-run -a -s "-screen 0 1280x1024x24" bash -c "$run"; fi'

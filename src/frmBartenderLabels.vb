@@ -45,6 +45,9 @@ Public Class frmBartenderLabels
         ' Restarts the whole application, closing every open form. This runs even when the
         ' selector matched nothing and no setting was written.
         Application.Restart()
+        ' Called from this modal dialog, Restart under Mono closes every form but loses its quit
+        ' message, so Application.Run in Sub Main never returns: this copy ends here instead.
+        Environment.Exit(0)
 
     End Sub
 
