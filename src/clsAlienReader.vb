@@ -11,7 +11,7 @@ Public Class clsAlienReader
         Dim objReader As New nsAlienRFID2.clsReader
         blnAntenna0 = False : blnAntenna1 = False : blnAntenna2 = False : blnAntenna3 = False
         Try
-            objReader.ConnectAndLogin(strIPAddress, 23, "alien", "password")
+            objReader.ConnectAndLogin(strIPAddress, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             Dim blnStatus() As Boolean = objReader.GetAllAntennaStatus
             blnAntenna0 = blnStatus(0) : blnAntenna1 = blnStatus(1) : blnAntenna2 = blnStatus(2) : blnAntenna3 = blnStatus(3)
         Catch ex As Exception

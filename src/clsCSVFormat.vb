@@ -8,9 +8,10 @@ Public Class clsCSVFormat
     Sub New(ByVal dsIn As DataSet, ByVal inFilePath As String)
         dsDataToExport = dsIn
         strFilePath = inFilePath.Trim
-        ' Makes sure the target folder exists before any write; setFilePath does not do this.
+        ' Makes sure the target folder exists before any write; setFilePath does not do this. A bare
+        ' file name is written in the working folder.
         Dim direct As String = Path.GetDirectoryName(strFilePath)
-        If Not Directory.Exists(direct) Then Directory.CreateDirectory(direct)
+        If direct <> "" AndAlso Not Directory.Exists(direct) Then Directory.CreateDirectory(direct)
     End Sub
 
     Public Sub setFilePath(ByVal infilepath As String)
@@ -19,6 +20,7 @@ Public Class clsCSVFormat
     Function writeData() As Boolean
         Dim retval As Boolean = True
         Dim ctr As Integer = 0
+        Dim sw As StreamWriter = Nothing
         Try
 
             Dim dr As DataRow = dsDataToExport.Tables(0).NewRow
@@ -36,7 +38,6 @@ Public Class clsCSVFormat
                     Exit Do
                 End If
             Loop While ctr < 100
-            Dim sw As StreamWriter
             ' The header row is written only when the file is new, so appending to an existing
             ' file adds data rows only.
             If File.Exists(strFilePath) = False Then
@@ -59,9 +60,10 @@ Public Class clsCSVFormat
                     If (currentCol <> 0) Then
                         sw.Write(",")
                     End If
-                    ' Each value is wrapped in quotes, while the header names are not.
+                    ' Each value is wrapped in quotes, with its own quotes doubled, while the
+                    ' header names are not.
                     sw.Write(ControlChars.Quote)
-                    sw.Write(row(currentCol))
+                    sw.Write(row(currentCol).ToString.Replace(ControlChars.Quote, ControlChars.Quote & ControlChars.Quote))
                     sw.Write(ControlChars.Quote)
                 Next
                 sw.WriteLine()
@@ -71,13 +73,16 @@ Public Class clsCSVFormat
 
 
         Catch ex As Exception
+            retval = False
             MsgBox("writeData() : " & ex.ToString)
         Finally
+            If sw IsNot Nothing Then sw.Close()
         End Try
         Return retval
     End Function
     Function writeData(ByVal blnAppend As Boolean) As Boolean
         Dim retval As Boolean = True
+        Dim sw As StreamWriter = Nothing
 
         Try
 
@@ -93,7 +98,6 @@ Public Class clsCSVFormat
                     Windows.Forms.Application.DoEvents()
                 End If
             End If
-            Dim sw As StreamWriter
             If File.Exists(strFilePath) = False Then
                 sw = File.CreateText(strFilePath)
                 sw.Close()
@@ -116,7 +120,8 @@ Public Class clsCSVFormat
                     End If
                     sw.Write(ControlChars.Quote)
                     Dim colName As String = dsDataToExport.Tables(0).Columns(currentCol).ColumnName
-                    Select Case colName
+                    ' A null value is written empty, whatever its column.
+                    Select Case If(IsDBNull(row(currentCol)), "", colName)
                         ' Only these four column names are converted, and the match is on the
                         ' exact name; every other column is written as stored.
                         Case "Normal_Hours"
@@ -130,7 +135,7 @@ Public Class clsCSVFormat
                         Case "Double_Time_And_Half"
                             sw.Write(Format(([Math].Round((row(currentCol) / 60), 2)), "0.00"))
                         Case Else
-                            sw.Write(row(currentCol))
+                            sw.Write(row(currentCol).ToString.Replace(ControlChars.Quote, ControlChars.Quote & ControlChars.Quote))
                     End Select
 
                     sw.Write(ControlChars.Quote)
@@ -142,8 +147,10 @@ Public Class clsCSVFormat
 
 
         Catch ex As Exception
+            retval = False
             MsgBox("writeData() : " & ex.ToString)
         Finally
+            If sw IsNot Nothing Then sw.Close()
         End Try
         Return retval
     End Function

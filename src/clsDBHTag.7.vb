@@ -521,8 +521,7 @@ Partial Friend NotInheritable Class clsDbhTag
         Dim strProcessedTagNo As String = ""
         Dim strException As String = ""
         ' No transaction wraps the loop, so rows inserted before a failing row stay in place. Any
-        ' exception ends the loop and is handled in the Catch without being rethrown, so the
-        ' caller gets no signal that the import stopped early.
+        ' exception ends the loop and reaches the caller with the tag number it stopped at.
         Try
             Using cnn As New SqlConnection(g_strConnectionString)
                 cnn.Open()
@@ -592,6 +591,7 @@ Partial Friend NotInheritable Class clsDbhTag
             Else
                 strException += Chr(13) & Chr(10) & strTagNo
             End If
+            Throw New ApplicationException("clsDbhTag:Import - stopped at tag " & strException & ": " & ex.Message, ex)
         End Try
     End Sub
 

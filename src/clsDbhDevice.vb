@@ -462,12 +462,13 @@ Partial Friend NotInheritable Class clsDbhDevice
     Dim dtCurr As DataTable
     Dim strSQL As String
     Try
-      ' The sort text is concatenated straight into the SQL, so only word characters, brackets,
-      ' whitespace, commas and dots may pass. For example "[DeviceName] DESC, DeviceCode" is
-      ' accepted, but any text with a quote, semicolon, hyphen or parenthesis is rejected. Nothing
-      ' and the empty string also pass this check but leave ORDER BY with nothing after it, so the
-      ' query fails and surfaces as ApplicationException.
-      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^[\w\[\]\s,\.]*$") Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
+      ' The sort text is concatenated straight into the SQL, so only a comma-separated list of
+      ' column names (bracketed or dotted), each with an optional ASC or DESC, may pass. For example
+      ' "[DeviceName] DESC, DeviceCode" is accepted, but a second word after a column, or any text
+      ' with a quote, semicolon, hyphen or parenthesis, is rejected. Nothing and the empty string
+      ' also pass this check but leave ORDER BY with nothing after it, so the query fails and
+      ' surfaces as ApplicationException.
+      If strOrderBy IsNot Nothing AndAlso Not Regex.IsMatch(strOrderBy, "^(\s*\[?\w+\]?(\.\[?\w+\]?)*(\s+(ASC|DESC))?\s*(,(?!\s*$)|$))*$", RegexOptions.IgnoreCase) Then Throw New ApplicationException("Invalid sort expression: " & strOrderBy)
       strSQL = "SELECT " & _
           "[DeviceID], " & _
           "[DeviceName], " & _

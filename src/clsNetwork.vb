@@ -11,7 +11,7 @@ Public Class clsNetwork
 
     ''' <summary>
     ''' Returns the MAC as hyphen-separated hex pairs, e.g. six bytes give a string shaped like
-    ''' AA-BB-CC-DD-EE-FF.
+    ''' AA-BB-CC-DD-EE-FF, or an empty string when SendARP fails (the host did not answer).
     ''' </summary>
     Public Shared Function GetMAC(ByVal IPAddress As String) As String
             Dim ipDeet As System.Net.IPAddress = System.Net.IPAddress.Parse(IPAddress)
@@ -22,7 +22,7 @@ Public Class clsNetwork
             Dim macAddrLen As Integer = CType(macA.Length, Integer)
             ' IPAddress.Address throws for an IPv6 address, so only IPv4 strings can be resolved
             ' here.
-            SendARP(CType(ipDeet.Address, UInt32), 0, CType(macA, Byte()), macAddrLen)
+            If SendARP(CType(ipDeet.Address, UInt32), 0, CType(macA, Byte()), macAddrLen) <> 0 Then Return ""
             ' Only the macAddrLen bytes reported by SendARP are formatted.
             Dim str As String = System.BitConverter.ToString(CType(macA, Byte()), 0, macAddrLen)
             GetMAC = str.ToString

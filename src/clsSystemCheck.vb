@@ -22,7 +22,7 @@ Public Class clsSystemCheck
         strError = ""
 
         Try
-            nsAlienRFID2.ConnectAndLogin(strIPAddress, 23, "alien", "password")
+            nsAlienRFID2.ConnectAndLogin(strIPAddress, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             strReaderName = nsAlienRFID2.ReaderName
             ReaderNumber = nsAlienRFID2.ReaderNumber
             strMACAddress = clsNetwork.GetMAC(strIPAddress)
@@ -49,6 +49,7 @@ Public Class clsSystemCheck
         Catch ex As Exception
             ' ReaderNumber is still "" if the failure came before the reader number was read.
             strError = strError + "Can not connect to reader number " + ReaderNumber
+            nsAlienRFID2.Disconnect()
         End Try
 
         If String.IsNullOrEmpty(strError) Then
@@ -87,7 +88,7 @@ Public Class clsSystemCheck
                 Try
                     ReaderNumber = CStr(dtDevices.Rows(intDeviceCounter).Item("DeviceCode"))
 
-                    nsAlienRFID2.ConnectAndLogin(strDeviceID, 23, "alien", "password")
+                    nsAlienRFID2.ConnectAndLogin(strDeviceID, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
                     strReaderName = nsAlienRFID2.ReaderName
                     ReaderNumber = nsAlienRFID2.ReaderNumber
                     strMACAddress = clsNetwork.GetMAC(strDeviceID)
@@ -112,6 +113,7 @@ Public Class clsSystemCheck
 
                 Catch ex As Exception
                     strError = strError + "Can not connect to reader number " + ReaderNumber
+                    nsAlienRFID2.Disconnect()
                 End Try
             Else
                 ' The reader was never reached, so the number comes from the stored DeviceCode.

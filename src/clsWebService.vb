@@ -42,7 +42,7 @@ Public Class clsWebService
         End Try
     End Sub
     Sub Dispose()
-        ws.Dispose()
+        If ws IsNot Nothing Then ws.Dispose()
     End Sub
     ''' <summary>
     ''' These numeric values are sent as-is in BaleTag.Direction.

@@ -100,6 +100,7 @@ Public Class frmBartenderLabels
             Me.txtLabelFormat1.Text = fd.FileName
 
         End If
+        fd.Dispose()
 
     End Sub
 

@@ -124,8 +124,9 @@ Partial Public Class frmMainReader
                 ' handler starts a new worker, which gives a polling cycle of about one minute.
                 timeDelayMiliSecs = 60000 '60 seconds
 
-                '* Count elapsed time, stop early when cancelled ...
-                Do While (timerTickCount + timeDelayMiliSecs) > System.Environment.TickCount
+                '* Count elapsed time, stop early when cancelled ... The difference is taken modulo
+                '* 2^32, so the wait also ends when the tick count wraps.
+                Do While ((System.Environment.TickCount - timerTickCount) And &HFFFFFFFFL) < timeDelayMiliSecs
                     Application.DoEvents()
                     ' Check cancel pending function.
                     If bg_WebService.CancellationPending Then
@@ -135,9 +136,13 @@ Partial Public Class frmMainReader
             End Using
 
         Catch ex As Exception
-            ' The handler treats an exception as a cancellation. It restarts the worker unless
-            ' bg_WebService_Stop has set the exit flag.
+            ' The handler treats an exception as a cancellation. It restarts the worker, after the
+            ' same 60 second wait, unless bg_WebService_Stop has set the exit flag.
             e.Cancel = True
+            Dim lngErrorTickCount As Long = System.Environment.TickCount
+            Do While ((System.Environment.TickCount - lngErrorTickCount) And &HFFFFFFFFL) < 60000 AndAlso Not bg_WebService.CancellationPending
+                Threading.Thread.Sleep(100)
+            Loop
         End Try
 
         ' Check cancel pending function.
@@ -213,11 +218,11 @@ Partial Public Class frmMainReader
             If Not String.IsNullOrEmpty(m_strIpAddress1) Then
                 ' Readers are reached on port 23. Each reader is connected only when its IP
                 ' address is configured.
-                nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, "alien", "password")
+                nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             End If
 
             If Not String.IsNullOrEmpty(m_strIpAddress2) Then
-                nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, "alien", "password")
+                nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             End If
 
             'Loop while no event exists
@@ -509,8 +514,10 @@ Partial Public Class frmMainReader
     Private Sub bg_ARGTSync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg_ARGTSync.RunWorkerCompleted
 
         Try
-            ' An error leaves the timer disabled, so no further sync is scheduled.
+            ' After an error the next sync is scheduled as after a completed one.
             If e.Error IsNot Nothing Then
+                Logging("bg_ARGTSync - " & e.Error.Message)
+                m_tmrARGTSync.Enabled = True
             ElseIf e.Cancelled Then
                 bg_ARGTSync.Dispose()
                 blnARGTSync_Exit = False

@@ -27,6 +27,7 @@ Partial Public Class frmMainReader
         Dim strArr3() As String
         Dim chrDirection As Char
         Dim chrLast As Char
+        Dim chrTagDirection As Char
 
         ' The exit flag is reset on every start. The worker instance is new each time, but the
         ' flag is a form field.
@@ -36,7 +37,7 @@ Partial Public Class frmMainReader
             m_strRFiDData = ""
 
             'Connect To RFiD
-            nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, "alien", "password")
+            nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             Threading.Thread.Sleep(1000)
 
             m_strReaderNumber1 = nsAlienRFID1.ReaderNumber
@@ -119,13 +120,14 @@ Partial Public Class frmMainReader
                     m_strBatchNumber1 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
                 Else
                     ' The last six characters of the batch number are the HHmmss time it was
-                    ' opened. They are rebuilt as a time on today's date to measure how old the
-                    ' batch is.
+                    ' opened. They are rebuilt as a time on today's date, or yesterday's when that
+                    ' lies ahead (a batch opened before midnight), to measure how old the batch is.
                     strKey = Microsoft.VisualBasic.Right(m_strBatchNumber1, 6)
 
                     strTime = Mid(strKey, 1, 2) & ":" & Mid(strKey, 3, 2) & ":" & Mid(strKey, 5, 2)
-                    dtmLast = CDate(Format(Now, "dd/MM/yyyy " & strTime))
-                    dtmNow = CDate(Format(Now, "dd/MM/yyyy HH:mm:ss"))
+                    dtmLast = Today.Add(TimeSpan.Parse(strTime))
+                    dtmNow = Now
+                    If dtmLast > dtmNow Then dtmLast = dtmLast.AddDays(-1)
 
                     ' Example: a batch ending "140509" with m_intBatchPollingTimer = 300 is kept
                     ' until 14:10:09. From then on the next pass opens a new batch.
@@ -176,30 +178,30 @@ Partial Public Class frmMainReader
                             ' Spaces are removed from the ID before it is checked, buffered or
                             ' logged.
                             strTagID = Replace(strTagID, " ", "")
+                            chrTagDirection = chrDirection
 
                             If clsDbhBuffer.Check(cn, strTagID) = False Then
                                 'Not Yet Read
                                 clsDbhBuffer.Insert(cn, m_strBatchNumber1, strTagID, m_strReaderName1, m_strReaderNumber1, chrDirection, 0, 0, Now, False, Nothing)
                             Else
                                 ' When CheckReturn is False the direction is flipped and the tag
-                                ' is buffered again in the current batch. The flip changes
-                                ' chrDirection itself, so the log row for this tag and every later
-                                ' tag in the same read use the flipped value.
-                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrDirection) = False Then
+                                ' is buffered again in the current batch. The flip is kept in
+                                ' chrTagDirection, so only this tag's buffer and log rows use it.
+                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrTagDirection) = False Then
                                     'Is Return
-                                    Select Case chrDirection
+                                    Select Case chrTagDirection
                                         Case "I"c
-                                            chrDirection = "O"c
+                                            chrTagDirection = "O"c
                                         Case "O"c
-                                            chrDirection = "I"c
+                                            chrTagDirection = "I"c
                                     End Select
 
-                                    clsDbhBuffer.Insert(cn, m_strBatchNumber1, strTagID, m_strReaderName1, m_strReaderNumber1, chrDirection, 0, 0, Now, False, Nothing)
+                                    clsDbhBuffer.Insert(cn, m_strBatchNumber1, strTagID, m_strReaderName1, m_strReaderNumber1, chrTagDirection, 0, 0, Now, False, Nothing)
                                 End If
                             End If
 
                             ' Every tag read is logged, whether or not a buffer row was added.
-                            clsDbhBufferLog.Insert(cn, m_strBatchNumber1, strTagID, m_strReaderName1, m_strReaderNumber1, chrDirection, 0, 0, Now, Now)
+                            clsDbhBufferLog.Insert(cn, m_strBatchNumber1, strTagID, m_strReaderName1, m_strReaderNumber1, chrTagDirection, 0, 0, Now, Now)
                         Next
 
                         cn.Close()
@@ -224,9 +226,10 @@ Partial Public Class frmMainReader
 
             nsAlienRFID1.Disconnect()
         Catch ex As Exception
-            ' Any exception ends the run as cancelled, and Disconnect is skipped. Unless the exit
-            ' flag is set, the completed handler waits 10 seconds and reconnects.
+            ' Any exception ends the run as cancelled, and the reader is disconnected. Unless the
+            ' exit flag is set, the completed handler waits 10 seconds and reconnects.
             e.Cancel = True
+            nsAlienRFID1.Disconnect()
         End Try
 
         If bg_ReadRFiD1.CancellationPending = True Then
@@ -266,7 +269,9 @@ Partial Public Class frmMainReader
                 bg_ReadRFiD1_Start()
             End If
         Catch ex As Exception
-
+            ' A failed grid refresh or health check must not stop the reader.
+            Logging("bg_ReadRFiD1_RunWorkerCompleted - " & ex.Message)
+            bg_ReadRFiD1_Start()
         End Try
     End Sub
     Private Sub bg_ReadRFiD1_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bg_ReadRFiD1.ProgressChanged
@@ -332,6 +337,7 @@ Partial Public Class frmMainReader
         Dim strArr3() As String
         Dim chrDirection As Char
         Dim chrLast As Char
+        Dim chrTagDirection As Char
 
         m_blnExitRF2 = False
 
@@ -339,7 +345,7 @@ Partial Public Class frmMainReader
             m_strRFiDData = ""
 
             'Connect To RFiD
-            nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, "alien", "password")
+            nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
             Threading.Thread.Sleep(1000)
 
             m_strReaderNumber2 = nsAlienRFID2.ReaderNumber
@@ -414,8 +420,9 @@ Partial Public Class frmMainReader
                     strKey = Microsoft.VisualBasic.Right(m_strBatchNumber2, 6)
 
                     strTime = Mid(strKey, 1, 2) & ":" & Mid(strKey, 3, 2) & ":" & Mid(strKey, 5, 2)
-                    dtmLast = CDate(Format(Now, "dd/MM/yyyy " & strTime))
-                    dtmNow = CDate(Format(Now, "dd/MM/yyyy HH:mm:ss"))
+                    dtmLast = Today.Add(TimeSpan.Parse(strTime))
+                    dtmNow = Now
+                    If dtmLast > dtmNow Then dtmLast = dtmLast.AddDays(-1)
 
                     If DateDiff(DateInterval.Second, dtmLast, dtmNow) >= m_intBatchPollingTimer Then
                         m_strBatchNumber2 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
@@ -458,25 +465,26 @@ Partial Public Class frmMainReader
                             strArr2 = Split(strArr(i), ",")
                             strTagID = Replace(strArr2(0), "Tag:", "")
                             strTagID = Replace(strTagID, " ", "")
+                            chrTagDirection = chrDirection
 
                             If clsDbhBuffer.Check(cn, strTagID) = False Then
                                 'Not Yet Read
                                 clsDbhBuffer.Insert(cn, m_strBatchNumber2, strTagID, m_strReaderName2, m_strReaderNumber2, chrDirection, 0, 0, Now, False, Nothing)
                             Else
-                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrDirection) = False Then
-                                    'Is Return
-                                    Select Case chrDirection
+                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrTagDirection) = False Then
+                                    'Is Return: the flipped direction is this tag's only.
+                                    Select Case chrTagDirection
                                         Case "I"c
-                                            chrDirection = "O"c
+                                            chrTagDirection = "O"c
                                         Case "O"c
-                                            chrDirection = "I"c
+                                            chrTagDirection = "I"c
                                     End Select
 
-                                    clsDbhBuffer.Insert(cn, m_strBatchNumber2, strTagID, m_strReaderName2, m_strReaderNumber2, chrDirection, 0, 0, Now, False, Nothing)
+                                    clsDbhBuffer.Insert(cn, m_strBatchNumber2, strTagID, m_strReaderName2, m_strReaderNumber2, chrTagDirection, 0, 0, Now, False, Nothing)
                                 End If
                             End If
 
-                            clsDbhBufferLog.Insert(cn, m_strBatchNumber2, strTagID, m_strReaderName2, m_strReaderNumber2, chrDirection, 0, 0, Now, Now)
+                            clsDbhBufferLog.Insert(cn, m_strBatchNumber2, strTagID, m_strReaderName2, m_strReaderNumber2, chrTagDirection, 0, 0, Now, Now)
                         Next
 
                         cn.Close()
@@ -496,6 +504,7 @@ Partial Public Class frmMainReader
             nsAlienRFID2.Disconnect()
         Catch ex As Exception
             e.Cancel = True
+            nsAlienRFID2.Disconnect()
         End Try
 
         If bg_ReadRFiD2.CancellationPending = True Then
@@ -531,7 +540,9 @@ Partial Public Class frmMainReader
                 bg_ReadRFiD2_Start()
             End If
         Catch ex As Exception
-
+            ' A failed grid refresh or health check must not stop the reader.
+            Logging("bg_ReadRFiD2_RunWorkerCompleted - " & ex.Message)
+            bg_ReadRFiD2_Start()
         End Try
     End Sub
     Private Sub bg_ReadRFiD2_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bg_ReadRFiD2.ProgressChanged

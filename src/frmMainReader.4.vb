@@ -155,11 +155,11 @@ Partial Public Class frmMainReader
             Populate_dg()
 
             m_tmrRefreshStatus = New System.Windows.Forms.Timer
-            If String.IsNullOrEmpty(clsDbhConfiguration.GetValue("HealthCheckTimer")) Then
+            If String.IsNullOrEmpty(clsDbhConfiguration.GetValue("HealthCheckTimer")) OrElse CDbl(clsDbhConfiguration.GetValue("HealthCheckTimer")) <= 0 Then
                 m_tmrRefreshStatus.Interval = 5000
             Else
                 ' HealthCheckTimer is stored in seconds and may be fractional: 2.5 becomes 2500
-                ' ms. When the setting is missing, 5000 ms is used.
+                ' ms. When the setting is missing, or not above zero, 5000 ms is used.
                 m_tmrRefreshStatus.Interval = CInt(1000 * CDbl(clsDbhConfiguration.GetValue("HealthCheckTimer")))
             End If
             ' The timer starts disabled with the check flag already raised, which is the same
@@ -332,8 +332,8 @@ Partial Public Class frmMainReader
 Look:
         Dim strValue As String = InputBox(strPromptInput, "Health Check Timer", strCurrentValue)
         ' IsNumeric accepts decimals. CInt then rounds to even, so 2.5 is stored as 2. Cancel
-        ' returns an empty string and leaves without saving.
-        If IsNumeric(strValue) = False Then
+        ' returns an empty string and leaves without saving. A timer needs a value above zero.
+        If IsNumeric(strValue) = False OrElse CInt(strValue) <= 0 Then
             If String.IsNullOrEmpty(strValue) Then
                 Exit Sub
             Else
@@ -400,9 +400,9 @@ Look:
         If String.IsNullOrEmpty(strCurrentValue) Then
             strCurrentValue = "[Blank]"
         End If
-        ' There is no validation here. Cancel stores an empty string, and pressing OK on an
-        ' unchanged prompt stores the literal text "[Blank]".
+        ' Cancel, or OK on an unchanged "[Blank]" prompt, keeps the stored value.
         Dim strValue As String = InputBox(strPromptInput, "Web Serivce User Name", strCurrentValue)
+        If strValue = "" OrElse strValue = "[Blank]" Then Exit Sub
         strCurrentValue = clsDbhConfiguration.GetValue("wsUserName")
         If String.IsNullOrEmpty(strCurrentValue) Then
             clsDbhConfiguration.Insert("wsUserName", strValue, "Web service user name")
@@ -422,6 +422,7 @@ Look:
             strCurrentValue = "[Blank]"
         End If
         Dim strValue As String = InputBox(strPromptInput, "Web Serivce Password", strCurrentValue)
+        If strValue = "" OrElse strValue = "[Blank]" Then Exit Sub
         strCurrentValue = clsDbhConfiguration.GetValue("wsPassword")
         If String.IsNullOrEmpty(strCurrentValue) Then
             clsDbhConfiguration.Insert("wsPassword", strValue, "Web service password")
@@ -441,6 +442,7 @@ Look:
             strCurrentValue = "[Blank]"
         End If
         Dim strValue As String = InputBox(strPromptInput, "Web Serivce URL", strCurrentValue)
+        If strValue = "" OrElse strValue = "[Blank]" Then Exit Sub
         strCurrentValue = clsDbhConfiguration.GetValue("wsURL")
         If String.IsNullOrEmpty(strCurrentValue) Then
             clsDbhConfiguration.Insert("wsURL", strValue, "Web service url")
@@ -460,6 +462,7 @@ Look:
             strCurrentValue = "[Blank]"
         End If
         Dim strValue As String = InputBox(strPromptInput, "Web Serivce URL", strCurrentValue)
+        If strValue = "" OrElse strValue = "[Blank]" Then Exit Sub
         strCurrentValue = clsDbhConfiguration.GetValue("wsDomain")
         If String.IsNullOrEmpty(strCurrentValue) Then
             clsDbhConfiguration.Insert("wsDomain", strValue, "Web service domain")
@@ -622,15 +625,22 @@ Look:
                         ' "C:\In\\a.txt", which becomes "C:\In\a.txt".
                         m_strSource = Replace(m_strSource, "\\", "\")
                         dtData = ValidateImportFile(m_strSource)
+                        ' A file of a type that cannot be read is skipped.
+                        If dtData.Tables.Count = 0 Then Continue For
 
                         ' The import time is stamped after validation and before the rows are
                         ' written.
                         dtImportDateTime = Now()
 
-                        ' The import comes before the delete, so a file whose import throws stays
-                        ' in the folder. Any exception here leaves the Do loop through the outer
-                        ' Catch, so importing stops until the worker is started again.
-                        clsDbhTag.Import(dtData)
+                        ' A failed import is logged; the rows before the failing one are in, so the
+                        ' file is removed and their labels printed as usual. Any other exception
+                        ' leaves the Do loop through the outer Catch, and the completed handler
+                        ' starts the worker again.
+                        Try
+                            clsDbhTag.Import(dtData)
+                        Catch ex As Exception
+                            Logging("bgImport_DoWork - " & ex.Message)
+                        End Try
                         File.Delete(m_strSource)
 
                         m_strLabelFormat = "LabelFormat1"
@@ -642,10 +652,15 @@ Look:
                         m_strSource = IO.Path.Combine(strTagImportPath1, strFileName)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         dtData = ValidateImportFile(m_strSource)
+                        If dtData.Tables.Count = 0 Then Continue For
 
                         dtImportDateTime = Now()
 
-                        clsDbhTag.Import(dtData)
+                        Try
+                            clsDbhTag.Import(dtData)
+                        Catch ex As Exception
+                            Logging("bgImport_DoWork - " & ex.Message)
+                        End Try
                         File.Delete(m_strSource)
 
                         m_strLabelFormat = "LabelFormat2"
@@ -654,12 +669,15 @@ Look:
                         End If
                     End If
 
-                    ' Cancellation is checked once per file entry, after that file is handled.
-                    ' Exit Do leaves both the For and the Do.
+                    ' Cancellation is checked once per file entry, after that file is handled,
+                    ' and after each pass. Exit Do leaves both the For and the Do.
                     If bgImport.CancellationPending Then
                         Exit Do
                     End If
                 Next
+                If bgImport.CancellationPending Then
+                    Exit Do
+                End If
             Loop
 
             If bgImport.CancellationPending Then

@@ -222,13 +222,13 @@ Partial Public Class frmMainReader
 
                 If String.IsNullOrEmpty(CStr(row("TagRFiD"))) Then
                     strLabelCount = Microsoft.VisualBasic.Right("000" & CStr(intLabelCount), 3)
-                    ' New RFID is the tag number, the Julian date, the time as hhmmss and a
+                    ' New RFID is the tag number, the Julian date, the time as HHmmss and a
                     ' three-digit running count, padded with zeros and cut to 24 characters. Count
                     ' 7 becomes "007"; count 1000 becomes "000", so counts wrap after 999. "hh" is
                     ' a 12-hour clock. A long tag number pushes the time and count past the
                     ' 24-character cut.
                     strRFiD = Microsoft.VisualBasic.Left(row("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now()) & _
-                                  Format(Now, "hhmmss") & strLabelCount & "000000000000000000000000000000", 24)
+                                  Format(Now, "HHmmss") & strLabelCount & "000000000000000000000000000000", 24)
                 Else
                     strRFiD = row("TagRFiD")
                 End If
@@ -253,7 +253,9 @@ Partial Public Class frmMainReader
             ds.Tables.Add(dt)
             Write_csv(ds)
         Catch ex As Exception
+            ' Logged and rethrown, so PrintLabels does not print an older label file.
             Logging("RetrieveDataForLabels - " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -302,7 +304,7 @@ Partial Public Class frmMainReader
                 If String.IsNullOrEmpty(CStr(row("TagRFiD"))) Then
                     strLabelCount = Microsoft.VisualBasic.Right("000" & CStr(intLabelCount), 3)
                     strRFiD = Microsoft.VisualBasic.Left(row("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now()) & _
-                                  Format(Now, "hhmmss") & strLabelCount & "000000000000000000000000000000", 24)
+                                  Format(Now, "HHmmss") & strLabelCount & "000000000000000000000000000000", 24)
                 Else
                     strRFiD = row("TagRFiD")
                 End If
@@ -341,7 +343,8 @@ Partial Public Class frmMainReader
             csvFile = New clsCSVFormat(ds, strFilePath)
         End If
 
-        csvFile.writeData()
+        ' A failed write stops the print, so the labels of an older file are not printed.
+        If Not csvFile.writeData() Then Throw New ApplicationException("The label file was not written.")
         clsGeneralMethods.DelaymSeconds(100)
 
         ' The DataSet passed in is disposed here, so callers must not use it afterwards.
@@ -395,11 +398,13 @@ Partial Public Class frmMainReader
     Private Sub PinkTagToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PinkTagToolStripMenuItem.Click
         Dim frmBartLbl1 As New frmBartenderLabels("LabelFormat1")
         frmBartLbl1.ShowDialog()
+        frmBartLbl1.Dispose()
     End Sub
 
     Private Sub YellowTagToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles YellowTagToolStripMenuItem.Click
         Dim frmBartLbl2 As New frmBartenderLabels("LabelFormat2")
         frmBartLbl2.ShowDialog()
+        frmBartLbl2.Dispose()
     End Sub
 
 
@@ -472,7 +477,7 @@ DOAGAIN:
 
         ' Non-numeric input prompts again with a stricter message. An empty reply, which is also
         ' what Cancel gives, leaves the setting unchanged.
-        If IsNumeric(strDelayTime) = False Then
+        If IsNumeric(strDelayTime) = False OrElse Math.Abs(CDbl(strDelayTime)) > Integer.MaxValue Then
             If String.IsNullOrEmpty(strDelayTime) Then
                 Exit Sub
             Else
@@ -481,8 +486,7 @@ DOAGAIN:
             End If
         Else
             ' Re-reading the setting decides between insert and update. CInt rounds to even, so
-            ' "2.5" stores 2 and "3.5" stores 4. A value outside the Integer range raises an
-            ' OverflowException here.
+            ' "2.5" stores 2 and "3.5" stores 4. A value outside the Integer range was asked again.
             strDelayTimer = clsDbhConfiguration.GetValue("DelayTimer")
             If String.IsNullOrEmpty(strDelayTimer) Then
                 clsDbhConfiguration.Insert("DelayTimer", CStr(CInt(strDelayTime)), " Delay Timer in seconds - import file to copy.")

@@ -68,9 +68,10 @@ Partial Public Class frmMainReader_V2
     Private Sub bg_ARGTSync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bg_ARGTSync.RunWorkerCompleted
 
         Try
-            ' After an error the timer stays disabled, so no later sync is scheduled.
+            ' After an error the next sync is scheduled as after a completed one.
             If (e.Error IsNot Nothing) Then
-
+                Logging("bg_ARGTSync - " & e.Error.Message)
+                m_tmrARGTSync.Enabled = True
             ElseIf e.Cancelled Then
 
                 bg_ARGTSync.Dispose()
@@ -131,7 +132,7 @@ Partial Public Class frmMainReader_V2
         Try
             Dim objWebService As New clsWebService
             Dim dsBuffer As DataSet
-            Dim strRegistrationNo As String
+            Dim strRegistrationNo As String = ""
 
             Dim dteCreated As Date
             Dim uniqueID As Guid
@@ -255,7 +256,8 @@ Partial Public Class frmMainReader_V2
                 ' which triggers the restart, and stops waiting as soon as a cancel is requested.
                 lngTicksToSleep = 60000
 
-                Do While (lngTickCount + lngTicksToSleep) > System.Environment.TickCount
+                ' The difference is taken modulo 2^32, so the wait also ends when the tick count wraps.
+                Do While ((System.Environment.TickCount - lngTickCount) And &HFFFFFFFFL) < lngTicksToSleep
                     Threading.Thread.Sleep(100)
                     If bg_WebService.CancellationPending Then
                         Exit Do
@@ -266,11 +268,16 @@ Partial Public Class frmMainReader_V2
 
         Catch ex As Exception
 
-            ' A caught error is reported as a cancel, so the completed handler restarts the pass
-            ' at once, without the 60 second wait, unless a stop was requested.
+            ' A caught error is reported as a cancel, so the completed handler restarts the pass,
+            ' after the same 60 second wait, unless a stop was requested.
             e.Cancel = True
 
             Call clsDbxLogging.Insert(Now, String.Format("ERROR - {0}", ex.Message))
+
+            Dim lngErrorTickCount As Long = Environment.TickCount
+            Do While ((System.Environment.TickCount - lngErrorTickCount) And &HFFFFFFFFL) < 60000 AndAlso Not bg_WebService.CancellationPending
+                Threading.Thread.Sleep(100)
+            Loop
 
         End Try
 
@@ -344,7 +351,7 @@ Partial Public Class frmMainReader_V2
         Try
             m_strRFiDData = ""
 
-            nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, "alien", "password")
+            nsAlienRFID1.ConnectAndLogin(m_strIpAddress1, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
 
             'Alien RFID 1
             System.Threading.Thread.Sleep(1000)
@@ -359,6 +366,7 @@ Partial Public Class frmMainReader_V2
                 Dim dteCurBatch As Date
                 Dim dteNow As Date
                 Dim chrCurBatchDirection As Char
+                Dim chrTagDirection As Char
 
                 Dim lightFieldsStr() As String
                 Dim lightFields() As String
@@ -384,10 +392,10 @@ Partial Public Class frmMainReader_V2
                     midField(10) = Mid(m_strBatchNumber, 11, 2)
 
                     ' The pieces give dd/MM/yy HH:mm:ss, so batch 150510150931 becomes "10/05/15
-                    ' 15:09:31" and CDate relies on a day-first date culture.
+                    ' 15:09:31", read day-first whatever the culture.
                     strCurBatch = String.Concat(midField)
-                    dteCurBatch = CType(Format(CDate(strCurBatch), "dd/MM/yyyy HH:mm:ss"), Date)
-                    dteNow = CType(Format(Now, "dd/MM/yyyy HH:mm:ss"), Date)
+                    dteCurBatch = Date.ParseExact(strCurBatch, "dd/MM/yy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+                    dteNow = Now
 
                     ' A batch lasts m_intBatchPollingTimer seconds from its start, not from the
                     ' last read. With 30, batch 150510150931 is replaced by the first pass at or
@@ -438,6 +446,7 @@ Partial Public Class frmMainReader_V2
                             lightFields = Split(lightFieldsStr(j), ",", , CompareMethod.Binary)
                             strTag = Replace(lightFields(0), "Tag:", "")
                             strTag = Replace(strTag, " ", "")
+                            chrTagDirection = chrCurBatchDirection
 
                             ' Order matters here. Vehicle tags are always buffered, and an unseen
                             ' tag is buffered with the batch direction. A seen tag is buffered
@@ -453,27 +462,26 @@ Partial Public Class frmMainReader_V2
                                 'Add to Inbound buffer
                                 clsDbhBuffer.Insert(cnBufferSelect, m_strBatchNumber, strTag, m_strReaderName1, m_strReaderNumber1, chrCurBatchDirection, 0, 0, Date.Now, False, Nothing)
 
-                            ElseIf clsDbhBuffer.CheckReturn(cnBufferSelect, strTag, chrCurBatchDirection) = False Then     'Is an Inbound that resulted in an Outbound before 'BATCH' went to zero
+                            ElseIf clsDbhBuffer.CheckReturn(cnBufferSelect, strTag, chrTagDirection) = False Then     'Is an Inbound that resulted in an Outbound before 'BATCH' went to zero
 
                                 'Add to Inbound buffer
-                                Select Case chrCurBatchDirection
+                                Select Case chrTagDirection
 
                                     Case "I"
-                                        ' The flipped direction stays in chrCurBatchDirection for
-                                        ' the remaining tags of this read, and it is what the log
-                                        ' row below records.
-                                        chrCurBatchDirection = "O"          'Change direction
+                                        ' The flipped direction is this tag's only, and it is what
+                                        ' the log row below records; the next tags keep the batch's.
+                                        chrTagDirection = "O"          'Change direction
                                     Case "O"
-                                        chrCurBatchDirection = "I"          'Change direction
+                                        chrTagDirection = "I"          'Change direction
 
                                 End Select
 
-                                clsDbhBuffer.Insert(cnBufferSelect, m_strBatchNumber, strTag, m_strReaderName1, m_strReaderNumber1, chrCurBatchDirection, 0, 0, Date.Now, False, Nothing)
+                                clsDbhBuffer.Insert(cnBufferSelect, m_strBatchNumber, strTag, m_strReaderName1, m_strReaderNumber1, chrTagDirection, 0, 0, Date.Now, False, Nothing)
 
                             End If
 
                             ' Every read line is logged, whether or not it was buffered.
-                            clsDbhBufferLog.Insert(cnBufferSelect, m_strBatchNumber, strTag, m_strReaderName1, m_strReaderNumber1, chrCurBatchDirection, 0, 0, Date.Now, Date.Now)
+                            clsDbhBufferLog.Insert(cnBufferSelect, m_strBatchNumber, strTag, m_strReaderName1, m_strReaderNumber1, chrTagDirection, 0, 0, Date.Now, Date.Now)
 
                         Next
 
@@ -500,6 +508,7 @@ Partial Public Class frmMainReader_V2
         Catch ex As Exception
 
             e.Cancel = True
+            nsAlienRFID1.Disconnect()
 
         End Try
 
@@ -548,7 +557,9 @@ Partial Public Class frmMainReader_V2
             End If
 
         Catch ex As Exception
-
+            ' A failed grid refresh or health check must not stop the reader.
+            Logging("bg_ReadRFiD1_RunWorkerCompleted - " & ex.Message)
+            bg_ReadRFiD1_Start()
         End Try
 
     End Sub

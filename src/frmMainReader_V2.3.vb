@@ -66,13 +66,14 @@ Partial Public Class frmMainReader_V2
 
         Dim strArray() As String, intBookingNo As Integer, strSplitArray() As String, intPalletNo As Integer
         Dim strNewBatchNumber As String, chrDirection As Char, dteFullDate As Date, dteCurrent As Date
+        Dim chrTagDirection As Char
         Dim strTagID As String
 
         Try
             m_blnExitRF2 = False
 
             m_strRFiDData = ""
-            nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, "alien", "password")
+            nsAlienRFID2.ConnectAndLogin(m_strIpAddress2, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
 
             System.Threading.Thread.Sleep(1000)
 
@@ -89,14 +90,11 @@ Partial Public Class frmMainReader_V2
                     m_strBatchNumber = Format$(Now(), "yyMMddHHmmss")
                 Else
                     ' This rebuilds the yyMMddHHmmss batch number as day-first text:
-                    ' "170618143005" becomes "18/06/17 14:30:05". CDate must therefore run under a
-                    ' culture that reads dd/MM/yy.
+                    ' "170618143005" becomes "18/06/17 14:30:05", read day-first whatever the culture.
                     strNewBatchNumber = Mid$(m_strBatchNumber, 5, 2) & "/" & Mid$(m_strBatchNumber, 3, 2) & "/" & Mid$(m_strBatchNumber, 1, 2) & " " & _
                                         Mid$(m_strBatchNumber, 7, 2) & ":" & Mid$(m_strBatchNumber, 9, 2) & ":" & Mid$(m_strBatchNumber, 11, 2)
-                    ' Formatting to text and assigning back to a Date keeps both values at whole
-                    ' seconds, so DateDiff compares like with like.
-                    dteFullDate = Format$(CDate(strNewBatchNumber), "dd/MM/yyyy HH:mm:ss")
-                    dteCurrent = Format$(Now(), "dd/MM/yyyy HH:mm:ss")
+                    dteFullDate = Date.ParseExact(strNewBatchNumber, "dd/MM/yy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+                    dteCurrent = Now()
                     ' check time different between date scan and current time >= polling timer -> new batchnumber
                     If DateDiff(DateInterval.Second, dteFullDate, dteCurrent) >= m_intBatchPollingTimer Then
                         m_strBatchNumber = Format$(Now(), "yyMMddHHmmss")
@@ -132,6 +130,7 @@ Partial Public Class frmMainReader_V2
                             ' Spaces are stripped here before the buffer lookup and insert.
                             strTagID = Replace(strSplitArray(0), "Tag:", "")
                             strTagID = Replace(strTagID, " ", "")
+                            chrTagDirection = chrDirection
 
                             ' The tag is not yet buffered, so it is inserted with the direction
                             ' found for this batch.
@@ -142,20 +141,21 @@ Partial Public Class frmMainReader_V2
 
                             Else
                                 ' Record Exist -> return 
-                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrDirection) = False Then
-                                    Select Case chrDirection
+                                If clsDbhBuffer.CheckReturn(cn, strTagID, chrTagDirection) = False Then
+                                    ' The flipped direction is this tag's only.
+                                    Select Case chrTagDirection
                                         Case "I"
-                                            chrDirection = "O"
+                                            chrTagDirection = "O"
                                         Case "O"
-                                            chrDirection = "I"
+                                            chrTagDirection = "I"
                                     End Select
 
-                                    clsDbhBuffer.Insert(cn, m_strBatchNumber, strTagID, m_strReaderName2, m_strReaderNumber2, chrDirection, 0, 0, Now(), False, Nothing)
+                                    clsDbhBuffer.Insert(cn, m_strBatchNumber, strTagID, m_strReaderName2, m_strReaderNumber2, chrTagDirection, 0, 0, Now(), False, Nothing)
 
                                 End If
                             End If
                             ' Insert Buffer LOG
-                            clsDbhBufferLog.Insert(cn, m_strBatchNumber, strTagID, m_strReaderName2, m_strReaderNumber2, chrDirection, 0, 0, Now(), Now())
+                            clsDbhBufferLog.Insert(cn, m_strBatchNumber, strTagID, m_strReaderName2, m_strReaderNumber2, chrTagDirection, 0, 0, Now(), Now())
 
                         Next intPalletNo
                         cn.Close()
@@ -181,6 +181,7 @@ Partial Public Class frmMainReader_V2
             ' Any failure ends the run as cancelled. With m_blnExit2 still False,
             ' RunWorkerCompleted waits and starts a new worker, so connection errors are retried.
             e.Cancel = True
+            nsAlienRFID2.Disconnect()
         End Try
 
         If bg_ReadRFiD2.CancellationPending = True Then
@@ -237,7 +238,9 @@ Partial Public Class frmMainReader_V2
             End If
 
         Catch ex As Exception
-            ' nothing
+            ' A failed grid refresh or health check must not stop the reader.
+            Logging("bg_ReadRFiD2_RunWorkerCompleted - " & ex.Message)
+            bg_ReadRFiD2_Start()
         End Try
 
 
@@ -418,11 +421,11 @@ Partial Public Class frmMainReader_V2
             Populate_dg()
 
             m_tmrRefreshStatus = New Timer
-            If String.IsNullOrEmpty(clsDbhConfiguration.GetValue("HealthCheckTimer")) = True Then
+            If String.IsNullOrEmpty(clsDbhConfiguration.GetValue("HealthCheckTimer")) = True OrElse CDbl(clsDbhConfiguration.GetValue("HealthCheckTimer")) <= 0 Then
                 m_tmrRefreshStatus.Interval = 5000
             Else
                 ' The setting is in seconds and may be fractional, so "2.5" gives 2500 ms. An
-                ' empty setting gives 5000 ms.
+                ' empty setting, or one not above zero, gives 5000 ms.
                 m_tmrRefreshStatus.Interval = CInt(1000 * CDbl(clsDbhConfiguration.GetValue("HealthCheckTimer")))
             End If
 
@@ -637,8 +640,8 @@ Partial Public Class frmMainReader_V2
         Do While True
             strInput = InputBox(strPrompt, "Health Check Timer", strValue)
             ' InputBox returns an empty string on Cancel, which ends the prompt. Any other text
-            ' that is not numeric asks again.
-            If IsNumeric(strInput) = False Then
+            ' that is not a number above zero asks again.
+            If IsNumeric(strInput) = False OrElse CInt(strInput) <= 0 Then
                 If String.IsNullOrEmpty(strInput) = True Then
                     ' User cancelling
                     Exit Do
@@ -657,6 +660,8 @@ Partial Public Class frmMainReader_V2
                 ' The new interval applies from the next time the timer is enabled.
                 m_tmrRefreshStatus.Interval = 1000 * CInt(strInput)
                 m_tmrRefreshStatus.Enabled = False
+                ' The next completed read runs a health check and enables the timer again.
+                m_blnHealthCheck = True
                 Exit Do
             End If
         Loop
@@ -720,9 +725,9 @@ Partial Public Class frmMainReader_V2
             strValue = "[Blank]"
         End If
 
-        ' Whatever InputBox returns is saved, including an empty string on Cancel or the "[Blank]"
-        ' placeholder if left unchanged.
+        ' Cancel, or OK on the "[Blank]" display text, keeps the stored value.
         strInput = InputBox(strPrompt, "Web Serivce User Name", strValue)
+        If strInput = "" OrElse strInput = "[Blank]" Then Exit Sub
 
         strValue = clsDbhConfiguration.GetValue("wsUserName")
         If String.IsNullOrEmpty(strValue) = True Then

@@ -34,6 +34,8 @@ Partial Public Class frmMainReader_V2
             currentPassword = "[Blank]"
         End If
         newPassword = InputBox(prompt, "Web Serivce Password", currentPassword)
+        ' Cancel, or OK on the "[Blank]" display text, keeps the stored value.
+        If newPassword = "" OrElse newPassword = "[Blank]" Then Exit Sub
         ' Re-read because currentPassword may now hold the "[Blank]" display text, which would
         ' wrongly send an empty setting down the Update path.
         currentPassword = clsDbhConfiguration.GetValue("wsPassword")
@@ -57,6 +59,7 @@ Partial Public Class frmMainReader_V2
             currentPath = "[Blank]"
         End If
         newPath = InputBox(prompt, "Web Serivce URL", currentPath)
+        If newPath = "" OrElse newPath = "[Blank]" Then Exit Sub
         currentPath = clsDbhConfiguration.GetValue("wsURL")
         If String.IsNullOrEmpty(currentPath) Then
             clsDbhConfiguration.Insert("wsURL", newPath, "Web service url")
@@ -78,6 +81,7 @@ Partial Public Class frmMainReader_V2
             strCurrentValue = "[Blank]"
         End If
         strNewValue = InputBox(prompt, "Web Serivce URL", strCurrentValue)
+        If strNewValue = "" OrElse strNewValue = "[Blank]" Then Exit Sub
         strCurrentValue = clsDbhConfiguration.GetValue("wsDomain")
         If String.IsNullOrEmpty(strCurrentValue) Then
             clsDbhConfiguration.Insert("wsDomain", strNewValue, "Web service domain")
@@ -210,7 +214,7 @@ RevalidateInput:
 
     ''' <summary>
     ''' Polling loop on the worker thread. It runs until cancellation is seen or an exception
-    ''' escapes to the outer Catch, which ends the loop.
+    ''' escapes to the outer Catch, which ends the loop. A file of a type it cannot read is skipped.
     ''' </summary>
     Private Sub bgImport_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgImport.DoWork
 
@@ -275,11 +279,18 @@ RevalidateInput:
                         ' The path keeps the file's real name, so that File.Delete finds it;
                         ' ValidateImportFile matches its extension case-insensitively.
                         ds = ValidateImportFile(m_strSource)
+                        If ds.Tables.Count = 0 Then Continue For
                         ' Taken just before the rows are written. GetDataset uses it as the lower
                         ' bound for tags created by this import.
                         dtImportDateTime = Now
                         'Import Tag Only.....
-                        clsDbhTag.Import(ds)
+                        Try
+                            clsDbhTag.Import(ds)
+                        Catch ex As Exception
+                            ' The rows before the failing one are in: the file is removed and
+                            ' their labels printed as usual, and the failure is logged.
+                            Logging("bgImport_DoWork - " & ex.Message)
+                        End Try
                         File.Delete(m_strSource)
                         m_strLabelFormat = "LabelFormat1"
                         If Not String.IsNullOrEmpty(m_strLabelFormat) Then
@@ -292,9 +303,16 @@ RevalidateInput:
                         m_strSource = IO.Path.Combine(strFilePath, dra.Name)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ds = ValidateImportFile(m_strSource)
+                        If ds.Tables.Count = 0 Then Continue For
                         dtImportDateTime = Now
                         'Import Tag Only.....
-                        clsDbhTag.Import(ds)
+                        Try
+                            clsDbhTag.Import(ds)
+                        Catch ex As Exception
+                            ' The rows before the failing one are in: the file is removed and
+                            ' their labels printed as usual, and the failure is logged.
+                            Logging("bgImport_DoWork - " & ex.Message)
+                        End Try
                         File.Delete(m_strSource)
                         m_strLabelFormat = "LabelFormat2"
                         '' print labels 
@@ -314,6 +332,7 @@ RevalidateInput:
                             System.Threading.Thread.Sleep(1000)
                         End If
                         ds = ValidateImportFile(m_strSource)
+                        If ds.Tables.Count = 0 Then Continue For
                         ''add record to vehicleTable....
 
                         ' vehicle data comimg in from ARGT
@@ -370,6 +389,10 @@ RevalidateInput:
                         Exit Do
                     End If
                 Next
+                ' Checked after each pass too, so a stop is seen while the folder is empty.
+                If bgImport.CancellationPending Then
+                    Exit Do
+                End If
             Loop
             If bgImport.CancellationPending Then
                 ' Flags the run as cancelled so RunWorkerCompleted disposes the worker instead of

@@ -38,17 +38,17 @@ Partial Public Class frmMainReader_V2
                     sqlColn.Open()
 
                     objDataSet = clsDbxVehicle.GetDataSetLike(sqlColn, New SqlClient.SqlParameter("@VehicleIsPrinted", False))
+                    ' The CSV is written first: if Write_csv fails, no row is marked printed, so
+                    ' the vehicles are read again next time. It disposes objDataSet, whose rows
+                    ' stay readable.
+                    Write_csv(objDataSet)
 
                     For Each objRowDbxVehicle In objDataSet.Tables(0).Rows
-                        ' Every vehicle row just read is marked printed before the CSV exists. If
-                        ' Write_csv then fails, those rows are already marked.
                         clsDbxVehicle.Update(sqlColn, objRowDbxVehicle.Item("VehicleID"), New SqlClient.SqlParameter("@VehicleIsPrinted", True))
                     Next
 
                     sqlColn.Close()
                 End Using
-                ' Write_csv runs after the connection is closed and disposes objDataSet.
-                Write_csv(objDataSet)
             Else
                 'Standard label format
                 objColumnGrowerNo = New DataColumn("GrowerNo", Type.GetType("System.String"))
@@ -99,12 +99,12 @@ Partial Public Class frmMainReader_V2
                         ' Only the last three digits of the counter are kept, so row 7 gives "007"
                         ' and row 1007 gives "007" again.
                         strwID = Strings.Right("000" & intCount, 3)
-                        ' A new code is TagNo, then the Julian date, then the time as hhmmss, then
+                        ' A new code is TagNo, then the Julian date, then the time as HHmmss, then
                         ' a three-digit counter, padded with zeros and cut to 24 characters. This
                         ' keeps it free of spaces so it stays scannable. For example, TagNo "040"
                         ' on the seventh row gets "007" before the zero padding. A long TagNo can
                         ' push the counter or the time past the 24-character cut.
-                        strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "hhmmss") & strwID & "000000000000000000000000000000", 24)
+                        strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strwID & "000000000000000000000000000000", 24)
                     Else
                         strRFiD = objRowDbxRFiD.Item("TagRFiD")
                     End If
@@ -131,9 +131,10 @@ Partial Public Class frmMainReader_V2
             End If
 
         Catch ex As Exception
-            ' Errors are only logged and not rethrown, so database updates made before the failure
-            ' stay in place.
+            ' Errors are logged and rethrown, so PrintLabels does not print an older label file.
+            ' Database updates made before the failure stay in place.
             Logging("RetrieveDataForLabels - " & ex.Message)
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -209,7 +210,7 @@ Partial Public Class frmMainReader_V2
                 ' 24-character one from TagNo, date, time and a three-digit counter.
                 If String.IsNullOrEmpty(objRowDbxRFiD.Item("TagRFiD")) Then
                     strwID = Strings.Right("000" & intCount, 3)
-                    strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "hhmmss") & strwID & "000000000000000000000000000000", 24)
+                    strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strwID & "000000000000000000000000000000", 24)
                 Else
                     strRFiD = objRowDbxRFiD.Item("TagRFiD")
                 End If
@@ -247,7 +248,8 @@ Partial Public Class frmMainReader_V2
         Else
             objCSV = New clsCSVFormat(ds, strLabelCSVPath)
         End If
-        objCSV.writeData()
+        ' A failed write stops the print, so the labels of an older file are not printed.
+        If Not objCSV.writeData() Then Throw New ApplicationException("The label file was not written.")
         clsGeneralMethods.DelaymSeconds(100)
         ' The caller's DataSet is disposed here, so callers must not use it after this call.
         ds.Dispose()
@@ -305,12 +307,14 @@ Partial Public Class frmMainReader_V2
         'otherwise call Format 1 Pink Tag
         Dim objfrm As New frmBartenderLabels("LabelFormat1")
         objfrm.ShowDialog()
+        objfrm.Dispose()
     End Sub
 
     Private Sub YellowTagToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles YellowTagToolStripMenuItem.Click
         'otherwise call Format 2 Yellow Tag
         Dim objfrm As New frmBartenderLabels("LabelFormat2")
         objfrm.ShowDialog()
+        objfrm.Dispose()
     End Sub
 
     Private Sub FileNameToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FileNameToolStripMenuItem.Click
@@ -391,15 +395,14 @@ Partial Public Class frmMainReader_V2
         Do
             strInput = InputBox(strWords, "Delay Timer", strTime)
             'do validation only.
-            If Not IsNumeric(strInput) Then
+            If Not IsNumeric(strInput) OrElse Math.Abs(CDbl(strInput)) > Integer.MaxValue Then
                 If String.IsNullOrEmpty(strInput) Then Exit Do
                 strWords = "Value has to be numeric only. Enter Delay Timer in seconds"
             Else
                 'update the value
                 strTime = clsDbhConfiguration.GetValue("DelayTimer")
                 If String.IsNullOrEmpty(strTime) Then
-                    ' CInt rounds fractional input, and a value outside the Integer range throws
-                    ' because nothing here catches it.
+                    ' CInt rounds fractional input; a value outside the Integer range was asked again.
                     clsDbhConfiguration.Insert("DelayTimer", CInt(strInput), " Delay Timer in seconds - import file to copy.")
                 Else
                     'value is there - ok to update.

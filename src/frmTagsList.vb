@@ -7,7 +7,7 @@ Public Class frmTagsList
     Dim clsBarTender As New clsBarTender
 
     ''' <summary>
-    ''' Reloads the grid from hTag using the filter boxes and date range. Any error is swallowed and
+    ''' Reloads the grid from hTag using the filter boxes and date range. Any error is shown and
     ''' leaves the grid as it was.
     ''' </summary>
     Private Sub populate_dg()
@@ -105,6 +105,7 @@ Public Class frmTagsList
             dg.DataSource = ds
             dg.DataBind()
         Catch ex As Exception
+            MessageBox.Show("Search - " & ex.Message, "Tags List", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -222,6 +223,7 @@ Public Class frmTagsList
                 Application.DoEvents()
             End If
         Catch ex As Exception
+            MessageBox.Show("Print Labels - " & ex.Message, "Tags List", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.lblStatus.Text = ""
             ' This runs even after the Exit Sub above. The grid then reloads with the saved codes,
@@ -279,10 +281,10 @@ Public Class frmTagsList
                     ' Pads the running count to 3 digits, so 7 gives "007". Past 999 only the last
                     ' three digits remain: 1234 gives "234".
                     strcount = Strings.Right("000" & intCount, 3)
-                    ' The generated code is the tag number, the Julian date, the time as hhmmss
+                    ' The generated code is the tag number, the Julian date, the time as HHmmss
                     ' and the 3-digit count, padded with zeros and cut to 24 characters. A long
                     ' tag number pushes the later parts past 24 and drops them.
-                    strRFiD = Strings.Left(row.Cells("TagTagNo").Value & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "hhmmss") & strcount & "000000000000000000000000000000", 24)
+                    strRFiD = Strings.Left(row.Cells("TagTagNo").Value & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strcount & "000000000000000000000000000000", 24)
                 Else
                     strRFiD = row.Cells("TagRFiD").Value
                 End If
@@ -317,15 +319,15 @@ Public Class frmTagsList
             CSVFormat = New clsCSVFormat(ds, csvLabelPath)
         End If
 
-        CSVFormat.writeData()
+        ' A failed write stops the print, so the labels of an older file are not printed.
+        If Not CSVFormat.writeData() Then Throw New ApplicationException("The label file was not written.")
         clsGeneralMethods.DelaymSeconds(100)
         ds.Dispose()
     End Sub
 
     Private Sub frmTagsList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The text puts day 1 first, so it reads as the first of the current month only where the
-        ' culture parses day before month.
-        dtFrom.Value = CDate(Format(Now, "1/MM/yyyy 00:00:00"))
+        ' The first of the current month, whatever the culture.
+        dtFrom.Value = New Date(Now.Year, Now.Month, 1)
         dtTo.Value = Now
         m_blnPrintSelect = False
         populate_dg()

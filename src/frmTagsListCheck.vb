@@ -111,6 +111,7 @@ Public Class frmTagsListCheck
             dg.ActiveRow = Nothing
 
         Catch ex As Exception
+            MessageBox.Show("Search - " & ex.Message, "Tags List", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
   
@@ -253,7 +254,7 @@ Public Class frmTagsListCheck
     End Sub
     Private Sub frmTagsList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Initialise
-        dtFrom.Value = (CDate(Format(Now, "1/MM/yyyy 00:00:00")))
+        dtFrom.Value = New Date(Now.Year, Now.Month, 1)
         dtTo.Value = Now
         m_blnSelect = True
         'Code
@@ -308,6 +309,9 @@ Public Class frmTagsListCheck
             populate_dg()
 
         Catch ex As Exception
+            ' The tags sent so far show as sent; the rest are still to be sent.
+            MessageBox.Show("Check Navision - " & ex.Message, "Tags List", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            populate_dg()
         End Try
 
         ' This sits outside the Try so the wait cursor is always reset, even when the send loop

@@ -22,6 +22,11 @@ Module mdlStart
     Public gStrDBLogName As String
 
     Public g_strBartenderPath As String
+    Public gStrSAPassword As String
+    ''' <summary>
+    ''' Set when a column could not be added, so the schema version is not stored.
+    ''' </summary>
+    Private m_blnSchemaChangeFailed As Boolean = False
 
     ''' <summary>
     ''' Edition, database name, scripts and files that the database set-up uses.
@@ -34,6 +39,7 @@ Module mdlStart
         gStrCreateTableFilePath = clsAppConfigSettings.ReadSetting("CreateTableFilePath")
         gStrDBFilePath = clsAppConfigSettings.ReadSetting("DBFilePath")
         gStrDBLogPath = clsAppConfigSettings.ReadSetting("DBLogPath")
+        gStrSAPassword = clsAppConfigSettings.ReadSetting("SAPassword")
 
     End Sub
 
@@ -79,20 +85,19 @@ Module mdlStart
         'table.  This is checking if the columns exist from the schema.
 
         Dim shouldRejoinDatabase As Boolean = False
+        ' ****** Change BuildNumber using .vb/ProjectProperties/ApplicationAssemblyInfo
+        Dim strNewVersion As String = Application.ProductVersion
+        Dim strCurVersion As String = Nothing
 
         Try
 
-            ' ****** Change BuildNumber using .vb/ProjectProperties/ApplicationAssemblyInfo
-            Dim strNewVersion As String = Application.ProductVersion
-            Dim strCurVersion As String = clsDbhConfiguration.GetValue("Database Version")
-            Dim intNewVersion As Integer = CInt(Replace(strNewVersion, ".", ""))
+            strCurVersion = clsDbhConfiguration.GetValue("Database Version")
             If String.IsNullOrEmpty(strCurVersion) Then
-                clsDbhConfiguration.Insert("Database Version", CStr(intNewVersion), "Database Schema version")
                 shouldRejoinDatabase = True
             Else
-                Dim intCurVersion As Integer = CInt(Replace(strCurVersion, ".", ""))
-                If intCurVersion < intNewVersion Then
-                    clsDbhConfiguration.Update("Database Version", CStr(intNewVersion), "Database Schema version")
+                ' Versions compare part by part (1.2.10 is lower than 1.3.0). A version stored as
+                ' digits only cannot be read, so the update runs and stores it anew.
+                If New Version(strCurVersion) < New Version(strNewVersion) Then
                     shouldRejoinDatabase = True
                 End If
             End If
@@ -121,6 +126,19 @@ Module mdlStart
             SQLAddFieldToTable("xVehicle", "VehicleEntryNo", DataType._String, 500)
             SQLAddFieldToTable("xVehicle", "VehicleRFiDConverted", DataType._String, 500)
             SQLAddFieldToTable("xVehicle", "VehicleIsPrinted", DataType._Bit)
+
+            ' The version is stored only after every change went in, so a failed one is tried again
+            ' on the next start.
+            If Not m_blnSchemaChangeFailed Then
+                Try
+                    If String.IsNullOrEmpty(strCurVersion) Then
+                        clsDbhConfiguration.Insert("Database Version", strNewVersion, "Database Schema version")
+                    Else
+                        clsDbhConfiguration.Update("Database Version", strNewVersion, "Database Schema version")
+                    End If
+                Catch ex As Exception
+                End Try
+            End If
 
         End If
 
@@ -195,6 +213,7 @@ Module mdlStart
 
         Catch ex As Exception
             blnFoundField = False
+            m_blnSchemaChangeFailed = True
             MessageBox.Show("mdlGeneralMethods - " + ex.Message, "SQLAddFieldToTable")
         End Try
 

@@ -180,7 +180,7 @@ Module mdlStartUpCheckFirstTimeRun
         Dim strSQL, strSQLCheck As String
 
         strSQL = ""
-        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=master;Persist Security Info=True;User ID=sa;Password=<sa-password>"
+        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=master;Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
 
         Try
 
@@ -265,7 +265,7 @@ Module mdlStartUpCheckFirstTimeRun
         Dim bln As Boolean = True
         Dim strSQL, strSQLCheck As String
 
-        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=" + gStrDatabaseName + ";Persist Security Info=True;User ID=sa;Password=<sa-password>"
+        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=" + gStrDatabaseName + ";Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
         strSQL = ""
 
         Try

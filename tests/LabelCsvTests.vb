@@ -15,6 +15,13 @@ Public Class LabelCsvTests
         Assert.True(New clsCSVFormat(ds, strPath).writeData())
 
         Assert.Equal({"TagNo,RFiD", """T2"",""E200"""}, File.ReadAllLines(strPath))
+
+        ' A bare file name is written in the working folder, and quotes in a value are doubled.
+        Environment.CurrentDirectory = Path.GetDirectoryName(strPath)
+        ds.Tables(0).Rows(0)("TagNo") = "5"" wide"
+        Assert.True(New clsCSVFormat(ds, "csvLabel.csv").writeData())
+        Assert.Equal({"TagNo,RFiD", """5"""" wide"",""E200"""}, File.ReadAllLines(strPath))
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
     End Sub
 
     <Fact>
@@ -26,6 +33,11 @@ Public Class LabelCsvTests
         Assert.Equal("Tag", ds.Tables(0).TableName)
         clsDbhTag.Import(ds)
         AssertImported("T30", "T31")
+
+        ' A row that cannot be imported stops the import with its tag number.
+        ds = TagFile("T32")
+        ds.Tables(0).Rows(0)("Grower Name") = DBNull.Value
+        Assert.Contains("T32", Assert.Throws(Of ApplicationException)(Sub() clsDbhTag.Import(ds)).Message)
     End Sub
 
     <Fact>

@@ -1,8 +1,8 @@
 ''' <summary>Readers, system check and the buffer, vehicle and photocell rules the reader loop rests on.</summary>
 Public Class ReaderTests
 
-    ' 127.0.0.1 has no ARP entry, so GetMAC gives the seven zero bytes of its unwritten buffer.
-    Private Const LoopbackMAC As String = "00-00-00-00-00-00-00"
+    ' 127.0.0.1 has no ARP entry, so GetMAC finds no MAC.
+    Private Const LoopbackMAC As String = ""
 
     Private Shared Function SystemCheck(ByRef strError As String) As Boolean
         Return clsSystemCheck.SystemCheck(strError)

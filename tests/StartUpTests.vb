@@ -50,12 +50,17 @@ Public Class StartUpTests
         Assert.Equal({"LoggingID", "LoggingDate", "LoggingMessage"}, fnColumns("xLogging"))
         Assert.Equal({"VehicleID", "VehicleDate", "VehicleRego", "VehicleDriver", "VehicleCarrierNo", "VehicleCarrierName", "VehicleEntryNo", "VehicleRFiDConverted", "VehicleIsPrinted"}, fnColumns("xVehicle"))
         Dim strVersion As String = clsDbhConfiguration.GetValue("Database Version")
-        Assert.Equal(Replace(FileVersionInfo.GetVersionInfo(GetType(mdlStart).Assembly.Location).ProductVersion, ".", ""), strVersion)
+        Assert.Equal(FileVersionInfo.GetVersionInfo(GetType(mdlStart).Assembly.Location).ProductVersion, strVersion)
 
         Dim strBefore As String = String.Join(",", {"hBuffer", "xLogging", "xVehicle"}.SelectMany(fnColumns))
         SchemaUpdate()
         Assert.Equal(strBefore, String.Join(",", {"hBuffer", "xLogging", "xVehicle"}.SelectMany(fnColumns)))
         Assert.Equal(1, Query("SELECT COUNT(*) FROM hConfiguration WHERE ConfigurationKey = 'Database Version'")(0)(0))
+
+        ' A lower version with more digits in a part, as 0.99.99.99 before 1.0.0.0, is updated too.
+        clsDbhConfiguration.Update("Database Version", "0.99.99.99", "Database Schema version")
+        SchemaUpdate()
+        Assert.Equal(strVersion, clsDbhConfiguration.GetValue("Database Version"))
     End Sub
 
     <Fact>
@@ -69,14 +74,19 @@ Public Class StartUpTests
         ImportTags("T60", "T61")
         clsDbhTag.Update(clsDbhTag.GetID(Open(), "T60"), New SqlParameter("@TagRFiD", strRFiDs(0)))
         clsDbhTag.Update(clsDbhTag.GetID(Open(), "T61"), New SqlParameter("@TagRFiD", strRFiDs(1)))
+        ' A tag last buffered inbound before the ReturnTimer is read first: it goes out, and the tags
+        ' after it keep the batch's inbound direction.
+        Dim strOld As String = "F" & Guid.NewGuid.ToString("N").Substring(0, 23).ToUpper
+        clsDbhConfiguration.Insert("ReturnTimer", "10", "Rescan Timer in minutes")
+        clsDbhBuffer.Insert(Open(), "OLD", strOld, "Reader One", "1", "I", 0, 0, Now.AddMinutes(-20), True, Now.AddMinutes(-20))
         Dim strTagFile As String = Path.Combine(RunFolder, "reader1.txt")
         Try
             Using frm As New frmMainReader_V2
                 frm.Show()
                 ' A pass without tags first, so that the batch is running when the tags come.
                 WaitFor(Function() False, 3)
-                File.WriteAllLines(strTagFile, strTags)
-                Assert.True(WaitFor(Function() CInt(Query("SELECT COUNT(*) FROM hBuffer")(0)(0)) >= 2, 30))
+                File.WriteAllLines(strTagFile, {strOld}.Concat(strTags))
+                Assert.True(WaitFor(Function() CInt(Query("SELECT COUNT(*) FROM hBuffer")(0)(0)) >= 4, 30))
                 File.WriteAllText(strTagFile, "")
                 ' The upload worker waits a minute between passes; restart it as the menus do.
                 CallPrivate(frm, "bg_WebService_Stop")
@@ -89,8 +99,9 @@ Public Class StartUpTests
             File.WriteAllText(strTagFile, "")
         End Try
 
-        Dim rows As DataRowCollection = Query("SELECT BufferRFID, BufferBatch, BufferDirection, BufferReaderName FROM hBuffer ORDER BY BufferRFID")
-        Assert.Equal(strRFiDs, rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).Distinct)
+        Dim rows As DataRowCollection = Query("SELECT BufferRFID, BufferBatch, BufferDirection, BufferReaderName FROM hBuffer WHERE BufferBatch <> 'OLD' ORDER BY BufferRFID")
+        Assert.Equal(strRFiDs.Concat({strOld}), rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).Distinct)
+        Assert.Equal({"I", "I", "O"}, rows.Cast(Of DataRow).Select(Function(r) CStr(r(2))))
         Assert.Matches("^\d{12}$", CStr(rows(0)(1)))
         Assert.Equal({"I", "Reader One"}, {CStr(rows(0)(2)), CStr(rows(0)(3))})
         Dim dicSent As Dictionary(Of String, String) = SentBaleTags().Last(Function(t) t("RFIDNo") = strRFiDs(0))
@@ -128,6 +139,10 @@ Public Class StartUpTests
         Using frm As New frmMainReader_V2
             frm.Show()
             Assert.True(WaitFor(Function() Directory.Exists(strPrinted) AndAlso Directory.GetFiles(strPrinted).Length > 0, 60))
+            ' A stop is seen while the folder is empty.
+            CallPrivate(frm, "bgImport_Stop")
+            Dim bgImport As ComponentModel.BackgroundWorker = frm.GetType().GetProperty("bgImport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+            Assert.True(WaitFor(Function() Not bgImport.IsBusy, 10))
             frm.Close()
         End Using
 

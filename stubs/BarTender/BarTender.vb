@@ -34,7 +34,7 @@ Module BarTender
                 Dim vals = l.Trim().Substring(1, l.Trim().Length - 2).Split(New String() {""","""}, StringSplitOptions.None)
                 Dim s = strLabel
                 For i = 0 To cols.Count - 1
-                    s = s.Replace("{" & cols(i) & "}", If(i < vals.Length, vals(i), ""))
+                    s = s.Replace("{" & cols(i) & "}", If(i < vals.Length, vals(i).Replace("""""", """"), ""))
                 Next
                 outLines.Add(s)
             Next
