@@ -17,11 +17,9 @@ Public Class LabelCsvTests
         Assert.Equal({"TagNo,RFiD", """T2"",""E200"""}, File.ReadAllLines(strPath))
 
         ' A bare file name is written in the working folder, and quotes in a value are doubled.
-        Environment.CurrentDirectory = Path.GetDirectoryName(strPath)
         ds.Tables(0).Rows(0)("TagNo") = "5"" wide"
-        Assert.True(New clsCSVFormat(ds, "csvLabel.csv").writeData())
-        Assert.Equal({"TagNo,RFiD", """5"""" wide"",""E200"""}, File.ReadAllLines(strPath))
-        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        Assert.True(New clsCSVFormat(ds, "csvBare.csv").writeData())
+        Assert.Equal({"TagNo,RFiD", """5"""" wide"",""E200"""}, File.ReadAllLines("csvBare.csv"))
     End Sub
 
     <Fact>

@@ -140,6 +140,7 @@ Public Class StartUpTests
             frm.Show()
             Assert.True(WaitFor(Function() Directory.Exists(strPrinted) AndAlso Directory.GetFiles(strPrinted).Length > 0, 60))
             ' A stop is seen while the folder is empty.
+            WaitFor(Function() False, 5)
             CallPrivate(frm, "bgImport_Stop")
             Dim bgImport As ComponentModel.BackgroundWorker = frm.GetType().GetProperty("bgImport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
             Assert.True(WaitFor(Function() Not bgImport.IsBusy, 10))
