@@ -95,8 +95,8 @@ Partial Friend NotInheritable Class clsDbhTag
         ' so the order of the Add calls does not matter. TagID is not produced by the database. It
         ' is the GUID created in this method.
         Const strSQL As String = "INSERT INTO [hTag] ([TagID], [TagTagNo], [TagRFiD], [TagARGTReferenceNo], [TagLocationCode], [TagTestModel], [TagPaddockNo], [TagSeason], [TagLotNo], [TagLevel], [TagSubAreaNo], [TagGroupNo], [TagBaleNo], [TagNoofBales], [TagNoofCores], [TagTotalCoreWgt], [TagNoofBaleTags], [TagNoofTestLabels], [TagCancelled], [TagTestResult], [TagTestLinesGenerated], [TagDescription], [TagInspector], [TagScheduledInspectionDate], [TagGrowerNo], [TagGrowerName], [TagPaddockName], [TagPrintSequence], [TagPrintSet], [TagReceipted], [TagDateCreated], [TagTimeCreated], [TagUserCreated], [TagGPSMappingRequired], [TagGPSMappingCompleted], [TagImportedDate], [TagSentToNav]) VALUES (@TagID, @TagTagNo, @TagRFiD, @TagARGTReferenceNo, @TagLocationCode, @TagTestModel, @TagPaddockNo, @TagSeason, @TagLotNo, @TagLevel, @TagSubAreaNo, @TagGroupNo, @TagBaleNo, @TagNoofBales, @TagNoofCores, @TagTotalCoreWgt, @TagNoofBaleTags, @TagNoofTestLabels, @TagCancelled, @TagTestResult, @TagTestLinesGenerated, @TagDescription, @TagInspector, @TagScheduledInspectionDate, @TagGrowerNo, @TagGrowerName, @TagPaddockName, @TagPrintSequence, @TagPrintSet, @TagReceipted, @TagDateCreated, @TagTimeCreated, @TagUserCreated, @TagGPSMappingRequired, @TagGPSMappingCompleted, @TagImportedDate, @TagSentToNav)"
-        ' Declared outside the Try so that the value can be returned after the Using block ends.
-        Dim guTagID As System.Guid
+        ' Declared outside the Try so that the value can be returned after the Try block ends.
+        Dim guidTagID As System.Guid
 
         ' The connection must already be open, and the transaction must belong to it. Otherwise
         ' ExecuteNonQuery fails and the error comes back through the ApplicationException wrapper
@@ -104,14 +104,14 @@ Partial Friend NotInheritable Class clsDbhTag
         ' outcome.
         Try
 
-            ' Initialise the guTagID variable - it will be passed back to the caller.
-            guTagID = System.Guid.NewGuid
+            ' Initialise the guidTagID variable - it will be passed back to the caller.
+            guidTagID = System.Guid.NewGuid
 
             ' Insert the Tag.
             Using cmd As New SqlCommand(strSQL, scConnection, stTransaction)
 
                 ' Add parameters.
-                cmd.Parameters.Add("@TagID", SqlDbType.UniqueIdentifier).Value = guTagID
+                cmd.Parameters.Add("@TagID", SqlDbType.UniqueIdentifier).Value = guidTagID
                 ' Each argument that is Nothing becomes DBNull.Value. A SqlParameter whose Value
                 ' is Nothing is treated as not supplied, and the INSERT would then fail. An empty
                 ' string is not Nothing, so "" is stored as an empty string rather than NULL.
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class clsDbhTag
         ' Reached only when ExecuteNonQuery did not throw. The key was created before the INSERT,
         ' so no read-back query is needed to learn it. The row exists only if the caller later
         ' commits the transaction. After a rollback, the returned GUID refers to no record.
-        Return guTagID
+        Return guidTagID
 
     End Function
 

@@ -141,169 +141,169 @@ Partial Friend NotInheritable Class clsDbhTag
             ' refuses to run a command on a connection that has a pending transaction unless
             ' the command carries that transaction. The Using block disposes only the command;
             ' the connection stays open and belongs to the caller.
-            Using Oblogcommand As New SqlCommand(strSQL, _
+            Using scCommand As New SqlCommand(strSQL, _
                                                  scConnection, _
                                                  stTransaction)
 
                 ' A Guid is a value type and can never be Nothing, so unlike the other
                 ' arguments the ID is added with no null branch.
-                Oblogcommand.Parameters.Add("@TagID", SqlDbType.UniqueIdentifier).Value = guidTagID
+                scCommand.Parameters.Add("@TagID", SqlDbType.UniqueIdentifier).Value = guidTagID
                 ' Only Nothing becomes NULL. An empty string is stored as an empty string, so
                 ' callers that want NULL must pass Nothing. Each parameter is added in exactly
                 ' one of the two branches, so every name appears once in the collection. No
                 ' Size is set, so the length is taken from each value.
                 If strTagTagNo Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagTagNo", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTagNo", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTagNo", SqlDbType.VarChar).Value = strTagTagNo
+                    scCommand.Parameters.Add("@TagTagNo", SqlDbType.VarChar).Value = strTagTagNo
                 End If
                 If strTagRFiD Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagRFiD", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagRFiD", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagRFiD", SqlDbType.VarChar).Value = strTagRFiD
+                    scCommand.Parameters.Add("@TagRFiD", SqlDbType.VarChar).Value = strTagRFiD
                 End If
                 If strTagARGTReferenceNo Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagARGTReferenceNo", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagARGTReferenceNo", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagARGTReferenceNo", SqlDbType.VarChar).Value = strTagARGTReferenceNo
+                    scCommand.Parameters.Add("@TagARGTReferenceNo", SqlDbType.VarChar).Value = strTagARGTReferenceNo
                 End If
                 If strTagLocationCode Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagLocationCode", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagLocationCode", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagLocationCode", SqlDbType.VarChar).Value = strTagLocationCode
+                    scCommand.Parameters.Add("@TagLocationCode", SqlDbType.VarChar).Value = strTagLocationCode
                 End If
                 If strTagTestModel Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagTestModel", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTestModel", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTestModel", SqlDbType.VarChar).Value = strTagTestModel
+                    scCommand.Parameters.Add("@TagTestModel", SqlDbType.VarChar).Value = strTagTestModel
                 End If
                 If strTagPaddockNo Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagPaddockNo", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagPaddockNo", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagPaddockNo", SqlDbType.VarChar).Value = strTagPaddockNo
+                    scCommand.Parameters.Add("@TagPaddockNo", SqlDbType.VarChar).Value = strTagPaddockNo
                 End If
                 ' Assigning the Nullable itself is enough when it has a value, because boxing
                 ' a Nullable(Of Integer) stores the plain Integer in Value. For example, a
                 ' season of 2 is sent as the Int 2. The HasValue test is still needed, because
                 ' a Nullable with no value boxes to Nothing rather than DBNull.
                 If intTagSeason.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagSeason", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagSeason", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagSeason", SqlDbType.Int).Value = intTagSeason
+                    scCommand.Parameters.Add("@TagSeason", SqlDbType.Int).Value = intTagSeason
                 End If
                 If strTagLotNo Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagLotNo", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagLotNo", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagLotNo", SqlDbType.VarChar).Value = strTagLotNo
+                    scCommand.Parameters.Add("@TagLotNo", SqlDbType.VarChar).Value = strTagLotNo
                 End If
                 If strTagLevel Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagLevel", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagLevel", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagLevel", SqlDbType.VarChar).Value = strTagLevel
+                    scCommand.Parameters.Add("@TagLevel", SqlDbType.VarChar).Value = strTagLevel
                 End If
                 If intTagSubAreaNo.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagSubAreaNo", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagSubAreaNo", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagSubAreaNo", SqlDbType.Int).Value = intTagSubAreaNo
+                    scCommand.Parameters.Add("@TagSubAreaNo", SqlDbType.Int).Value = intTagSubAreaNo
                 End If
                 If intTagGroupNo.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagGroupNo", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagGroupNo", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagGroupNo", SqlDbType.Int).Value = intTagGroupNo
+                    scCommand.Parameters.Add("@TagGroupNo", SqlDbType.Int).Value = intTagGroupNo
                 End If
                 If intTagBaleNo.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagBaleNo", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagBaleNo", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagBaleNo", SqlDbType.Int).Value = intTagBaleNo
+                    scCommand.Parameters.Add("@TagBaleNo", SqlDbType.Int).Value = intTagBaleNo
                 End If
                 If intTagNoofBales.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagNoofBales", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagNoofBales", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagNoofBales", SqlDbType.Int).Value = intTagNoofBales
+                    scCommand.Parameters.Add("@TagNoofBales", SqlDbType.Int).Value = intTagNoofBales
                 End If
                 If intTagNoofCores.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagNoofCores", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagNoofCores", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagNoofCores", SqlDbType.Int).Value = intTagNoofCores
+                    scCommand.Parameters.Add("@TagNoofCores", SqlDbType.Int).Value = intTagNoofCores
                 End If
                 ' SqlDbType.Float is the 8-byte SQL float and matches a .NET Double, so the
                 ' weight is sent without narrowing.
                 If dblTagTotalCoreWgt.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagTotalCoreWgt", SqlDbType.Float).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTotalCoreWgt", SqlDbType.Float).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTotalCoreWgt", SqlDbType.Float).Value = dblTagTotalCoreWgt
+                    scCommand.Parameters.Add("@TagTotalCoreWgt", SqlDbType.Float).Value = dblTagTotalCoreWgt
                 End If
                 If intTagNoofBaleTags.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagNoofBaleTags", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagNoofBaleTags", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagNoofBaleTags", SqlDbType.Int).Value = intTagNoofBaleTags
+                    scCommand.Parameters.Add("@TagNoofBaleTags", SqlDbType.Int).Value = intTagNoofBaleTags
                 End If
                 If intTagNoofTestLabels.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagNoofTestLabels", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagNoofTestLabels", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagNoofTestLabels", SqlDbType.Int).Value = intTagNoofTestLabels
+                    scCommand.Parameters.Add("@TagNoofTestLabels", SqlDbType.Int).Value = intTagNoofTestLabels
                 End If
                 If strTagCancelled Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagCancelled", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagCancelled", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagCancelled", SqlDbType.VarChar).Value = strTagCancelled
+                    scCommand.Parameters.Add("@TagCancelled", SqlDbType.VarChar).Value = strTagCancelled
                 End If
                 If strTagTestResult Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagTestResult", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTestResult", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTestResult", SqlDbType.VarChar).Value = strTagTestResult
+                    scCommand.Parameters.Add("@TagTestResult", SqlDbType.VarChar).Value = strTagTestResult
                 End If
                 If strTagTestLinesGenerated Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagTestLinesGenerated", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTestLinesGenerated", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTestLinesGenerated", SqlDbType.VarChar).Value = strTagTestLinesGenerated
+                    scCommand.Parameters.Add("@TagTestLinesGenerated", SqlDbType.VarChar).Value = strTagTestLinesGenerated
                 End If
                 If strTagDescription Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagDescription", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagDescription", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagDescription", SqlDbType.VarChar).Value = strTagDescription
+                    scCommand.Parameters.Add("@TagDescription", SqlDbType.VarChar).Value = strTagDescription
                 End If
                 If strTagInspector Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagInspector", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagInspector", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagInspector", SqlDbType.VarChar).Value = strTagInspector
+                    scCommand.Parameters.Add("@TagInspector", SqlDbType.VarChar).Value = strTagInspector
                 End If
                 ' The scheduled inspection date is sent as text, not as a DateTime. Whatever
                 ' string the caller gives is stored as it is, and no date check happens here.
                 If strTagScheduledInspectionDate Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagScheduledInspectionDate", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagScheduledInspectionDate", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagScheduledInspectionDate", SqlDbType.VarChar).Value = strTagScheduledInspectionDate
+                    scCommand.Parameters.Add("@TagScheduledInspectionDate", SqlDbType.VarChar).Value = strTagScheduledInspectionDate
                 End If
                 If intTagGrowerNo.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagGrowerNo", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagGrowerNo", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagGrowerNo", SqlDbType.Int).Value = intTagGrowerNo
+                    scCommand.Parameters.Add("@TagGrowerNo", SqlDbType.Int).Value = intTagGrowerNo
                 End If
                 If strTagGrowerName Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagGrowerName", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagGrowerName", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagGrowerName", SqlDbType.VarChar).Value = strTagGrowerName
+                    scCommand.Parameters.Add("@TagGrowerName", SqlDbType.VarChar).Value = strTagGrowerName
                 End If
                 If strTagPaddockName Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagPaddockName", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagPaddockName", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagPaddockName", SqlDbType.VarChar).Value = strTagPaddockName
+                    scCommand.Parameters.Add("@TagPaddockName", SqlDbType.VarChar).Value = strTagPaddockName
                 End If
                 If intTagPrintSequence.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagPrintSequence", SqlDbType.Int).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagPrintSequence", SqlDbType.Int).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagPrintSequence", SqlDbType.Int).Value = intTagPrintSequence
+                    scCommand.Parameters.Add("@TagPrintSequence", SqlDbType.Int).Value = intTagPrintSequence
                 End If
                 If strTagPrintSet Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagPrintSet", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagPrintSet", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagPrintSet", SqlDbType.VarChar).Value = strTagPrintSet
+                    scCommand.Parameters.Add("@TagPrintSet", SqlDbType.VarChar).Value = strTagPrintSet
                 End If
                 If strTagReceipted Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagReceipted", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagReceipted", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagReceipted", SqlDbType.VarChar).Value = strTagReceipted
+                    scCommand.Parameters.Add("@TagReceipted", SqlDbType.VarChar).Value = strTagReceipted
                 End If
                 ' SqlDbType.DateTime only covers the years 1753 to 9999. A DateTime that has a
                 ' value but falls before 1753, such as DateTime.MinValue, fails when the
@@ -311,54 +311,54 @@ Partial Friend NotInheritable Class clsDbhTag
                 ' steps of about 1/300 second, so 23:59:59.999 is stored as 00:00:00.000 of
                 ' the next day.
                 If dtTagDateCreated.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagDateCreated", SqlDbType.DateTime).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagDateCreated", SqlDbType.DateTime).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagDateCreated", SqlDbType.DateTime).Value = dtTagDateCreated
+                    scCommand.Parameters.Add("@TagDateCreated", SqlDbType.DateTime).Value = dtTagDateCreated
                 End If
                 ' The created date and the created time are two separate full DateTime
                 ' parameters. Each is stored exactly as passed, and neither is derived from
                 ' the other here.
                 If dtTagTimeCreated.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagTimeCreated", SqlDbType.DateTime).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagTimeCreated", SqlDbType.DateTime).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagTimeCreated", SqlDbType.DateTime).Value = dtTagTimeCreated
+                    scCommand.Parameters.Add("@TagTimeCreated", SqlDbType.DateTime).Value = dtTagTimeCreated
                 End If
                 If strTagUserCreated Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagUserCreated", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagUserCreated", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagUserCreated", SqlDbType.VarChar).Value = strTagUserCreated
+                    scCommand.Parameters.Add("@TagUserCreated", SqlDbType.VarChar).Value = strTagUserCreated
                 End If
                 If strTagGPSMappingRequired Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagGPSMappingRequired", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagGPSMappingRequired", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagGPSMappingRequired", SqlDbType.VarChar).Value = strTagGPSMappingRequired
+                    scCommand.Parameters.Add("@TagGPSMappingRequired", SqlDbType.VarChar).Value = strTagGPSMappingRequired
                 End If
                 If strTagGPSMappingCompleted Is Nothing Then
-                    Oblogcommand.Parameters.Add("@TagGPSMappingCompleted", SqlDbType.VarChar).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagGPSMappingCompleted", SqlDbType.VarChar).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagGPSMappingCompleted", SqlDbType.VarChar).Value = strTagGPSMappingCompleted
+                    scCommand.Parameters.Add("@TagGPSMappingCompleted", SqlDbType.VarChar).Value = strTagGPSMappingCompleted
                 End If
                 If dtTagImportedDate.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagImportedDate", SqlDbType.DateTime).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagImportedDate", SqlDbType.DateTime).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagImportedDate", SqlDbType.DateTime).Value = dtTagImportedDate
+                    scCommand.Parameters.Add("@TagImportedDate", SqlDbType.DateTime).Value = dtTagImportedDate
                 End If
                 ' Bit stores True as 1 and False as 0. No value gives NULL, which is a third
                 ' state distinct from False.
                 If blnTagSentToNav.HasValue = False Then
-                    Oblogcommand.Parameters.Add("@TagSentToNav", SqlDbType.Bit).Value = DBNull.Value
+                    scCommand.Parameters.Add("@TagSentToNav", SqlDbType.Bit).Value = DBNull.Value
                 Else
-                    Oblogcommand.Parameters.Add("@TagSentToNav", SqlDbType.Bit).Value = blnTagSentToNav
+                    scCommand.Parameters.Add("@TagSentToNav", SqlDbType.Bit).Value = blnTagSentToNav
                 End If
 
                 ' The affected-row count is not checked, so success means only that no
                 ' exception was raised. The row becomes permanent only when the caller commits
                 ' the transaction.
-                Oblogcommand.ExecuteNonQuery()
+                scCommand.ExecuteNonQuery()
 
             End Using
 
-        Catch Oex As System.Threading.ThreadAbortException
+        Catch exThread As System.Threading.ThreadAbortException
             ' A ThreadAbortException is rethrown with a plain Throw, which keeps its type and
             ' stack trace. Without this clause the general Catch below would wrap it in an
             ' ApplicationException.

@@ -15,8 +15,6 @@ Partial Friend NotInheritable Class clsDbhTag
 	 ByVal guidTagID As Guid) As DataSet
 
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -69,10 +67,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				End Using
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.GetDataSet: Error retrieving data " &
 			 "from table ""hTag"": " &
@@ -88,8 +86,6 @@ Partial Friend NotInheritable Class clsDbhTag
 	 ByVal guidTagID As Guid) As DataSet
 
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -142,10 +138,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				End Using
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.GetRecord: Error retrieving data " &
 			 "from table ""hTag"": " &
@@ -167,8 +163,6 @@ Partial Friend NotInheritable Class clsDbhTag
 		Dim listWhere As List(Of String)
 		Dim spParameter As SqlParameter
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -246,10 +240,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				End Using
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.GetRecord: Error retrieving data " &
 			 "from table ""hTag"": " &
@@ -267,8 +261,6 @@ Partial Friend NotInheritable Class clsDbhTag
 		Dim listWhere As List(Of String)
 		Dim spParameter As SqlParameter
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -349,10 +341,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				End Using
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.GetRecord: Error retrieving data " &
 			 "from table ""hTag"": " &
@@ -372,8 +364,6 @@ Partial Friend NotInheritable Class clsDbhTag
 	''' </summary>
 	Friend Shared Sub Delete(ByVal guidTagID As Guid)
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -388,10 +378,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				scConnection.Close()
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.Delete: Error deleting data " &
 			 "from table ""hTag"": " &
@@ -410,8 +400,6 @@ Partial Friend NotInheritable Class clsDbhTag
 	 ByVal guidTagID As Guid)
 
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -422,10 +410,10 @@ Partial Friend NotInheritable Class clsDbhTag
 				scmCommand.ExecuteNonQuery()
 			End Using
 
-		Catch Ex
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.Delete: Error deleting data " &
 			 "from table ""hTag"": " &
@@ -444,8 +432,6 @@ Partial Friend NotInheritable Class clsDbhTag
 	 ByVal guidTagID As Guid)
 
 		Dim strSQL As String
-		Dim Ex As ThreadAbortException
-		Dim exGeneral As Exception
 
 		Try
 
@@ -456,13 +442,13 @@ Partial Friend NotInheritable Class clsDbhTag
 				scmCommand.ExecuteNonQuery()
 			End Using
 
-		Catch Ex
+		' The abort is caught first and rethrown unchanged so it is never wrapped in the
+		' ApplicationException below, which callers would otherwise treat as an ordinary data
+		' error.
+		Catch exThreadAbort As ThreadAbortException
 			Throw
 
-		Catch exGeneral
-			' The abort is caught first and rethrown unchanged so it is never wrapped in the
-			' ApplicationException below, which callers would otherwise treat as an ordinary data
-			' error.
+		Catch exGeneral As Exception
 			Throw New ApplicationException(
 			 "clsDbhTag.Delete: Error deleting data " &
 			 "from table ""hTag"": " &
@@ -471,6 +457,10 @@ Partial Friend NotInheritable Class clsDbhTag
 		End Try
 
 	End Sub
+
+#End Region
+
+#Region " IMPORT "
 
     Friend Shared Sub Import(ByVal ds As DataSet)
         Dim strTagNo As String = ""
@@ -502,23 +492,11 @@ Partial Friend NotInheritable Class clsDbhTag
         Dim intPrintSequence As Integer
         Dim strPrintSet As String
         Dim strReceipted As String
-        Dim strSentToNav As String
         Dim dtmDateCreated As Date
         Dim dtmTimeCreated As Date
         Dim strUserCreated As String
         Dim GPSMappingRequired As String
         Dim GPSMappingCompleted As String
-        Dim intReceiptMethod As Integer
-        Dim intQuantityToReceive As Integer
-        Dim intQuantityReceived As Integer
-        Dim intQualityGradeCode As Integer
-        Dim intQualityResultCode As Integer
-        Dim intPayCode As Integer
-        Dim intVariationCode As Integer
-        Dim strContainersUsed As String
-        Dim strStorageLocation As String
-        Dim strTagNos As String = ""
-        Dim strProcessedTagNo As String = ""
         Dim strException As String = ""
         ' No transaction wraps the loop, so rows inserted before a failing row stay in place. Any
         ' exception ends the loop and reaches the caller with the tag number it stopped at.
@@ -545,8 +523,8 @@ Partial Friend NotInheritable Class clsDbhTag
 
 
                     ' Every imported tag gets these fixed values. Counts start at 1, test result
-                    ' is "Negative", sent-to-accounting is "No", and the creating user is "RFiD
-                    ' System".
+                    ' is "Negative", and the creating user is "RFiD System"; TagSentToNav is
+                    ' stored as False.
                     intNoofBales = 1
                     intNoofCores = 1
                     dblTotalCoreWgt = 1
@@ -573,7 +551,6 @@ Partial Friend NotInheritable Class clsDbhTag
                     dtmDateCreated = Now()
                     dtmTimeCreated = Now()
                     strUserCreated = "RFiD System"
-                    strSentToNav = "No"
                     GPSMappingRequired = "No"
                     GPSMappingCompleted = "No"
 
@@ -589,7 +566,7 @@ Partial Friend NotInheritable Class clsDbhTag
             If String.IsNullOrEmpty(strException) Then
                 strException = strTagNo
             Else
-                strException += Chr(13) & Chr(10) & strTagNo
+                strException += vbCrLf & strTagNo
             End If
             Throw New ApplicationException("clsDbhTag:Import - stopped at tag " & strException & ": " & ex.Message, ex)
         End Try
@@ -599,12 +576,13 @@ Partial Friend NotInheritable Class clsDbhTag
 
 #Region " DB-SPECIFIC FUNCTIONS "
     ''' <summary>
-    ''' Each of these readers uses the caller's open connection with no transaction, so the
-    ''' connection must be open, have no other open reader, and have no pending local transaction.
+    ''' Uses the caller's open connection with no transaction, as GetRFiD, GetID, CheckRFiDTag and
+    ''' GetTagNo do, so the connection must be open, have no other open reader, and have no pending
+    ''' local transaction.
     ''' </summary>
     Friend Shared Function GetNoOfBales(ByVal cnn As SqlClient.SqlConnection, ByVal strTagNo As String) As Integer
         Dim cmd As SqlClient.SqlCommand
-        Dim sngNoOfBales As Integer = 0
+        Dim intNoOfBales As Integer = 0
         Dim rdr As SqlClient.SqlDataReader
         Dim strSelect As String
         ' GROUP BY yields one row per matching tag number, or no row at all. For example, three
@@ -621,10 +599,10 @@ Partial Friend NotInheritable Class clsDbhTag
         rdr = cmd.ExecuteReader
 
         While rdr.Read = True
-            sngNoOfBales = CInt(rdr(0))
+            intNoOfBales = CInt(rdr(0))
         End While
         rdr.Close()
-        Return sngNoOfBales
+        Return intNoOfBales
     End Function
     ''' <summary>
     ''' If no row matches, "" is returned. If several rows share the TagID, the last one read wins.

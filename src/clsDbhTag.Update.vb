@@ -1,7 +1,6 @@
 #Region "Imports "
 
 Imports System.Data.SqlClient
-Imports Infragistics.Win.UltraWinExplorerBar
 
 
 #End Region
