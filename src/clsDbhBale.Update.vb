@@ -5,39 +5,39 @@ Partial Friend NotInheritable Class clsDbhBale
 #Region "Update"
 
     ''' <summary>Updates a record in the table.</summary>
-    ''' <param name="lngBaleID">Balereplaces the value of the [BaleID] field.</param>
-	''' <param name="strBaleRFiDNo">Balereplaces the value of the [BaleRFiDNo] field.</param>
-	''' <param name="strBaleDeviceCodeLast">Balereplaces the value of the [BaleDeviceCodeLast] field.</param>
-	''' <param name="dtBaleDateTimeLast">Balereplaces the value of the [BaleDateTimeLast] field.</param>
-	''' <param name="strBaleSite">Balereplaces the value of the [BaleSite] field.</param>
-	''' <param name="strBaleDeviceCodePrevious">Balereplaces the value of the [BaleDeviceCodePrevious] field.</param>
-	''' <param name="strBaleTagNo">Balereplaces the value of the [BaleTagNo] field.</param>
-	''' <param name="decBaleGPSLatitude">Balereplaces the value of the [BaleGPSLatitude] field.</param>
-	''' <param name="decBaleGPDLongitude">Balereplaces the value of the [BaleGPDLongitude] field.</param>
-	''' <param name="strBaleDirection">Balereplaces the value of the [BaleDirection] field.</param>
-	''' <param name="strBaleLotNo">Balereplaces the value of the [BaleLotNo] field.</param>
-	''' <param name="strBaleSeason">Balereplaces the value of the [BaleSeason] field.</param>
-	''' <param name="strBaleARGTStatus">Balereplaces the value of the [BaleARGTStatus] field.</param>
-	''' <param name="strBaleARGTLevel">Balereplaces the value of the [BaleARGTLevel] field.</param>
-	''' <param name="strBaleInboundDocketNo">Balereplaces the value of the [BaleInboundDocketNo] field.</param>
-	''' <param name="strBaleInboundDocketType">Balereplaces the value of the [BaleInboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeIn">Balereplaces the value of the [BaleDateTimeIn] field.</param>
-	''' <param name="strBaleOutBoundDocketNo">Balereplaces the value of the [BaleOutBoundDocketNo] field.</param>
-	''' <param name="strBaleOutboundDocketType">Balereplaces the value of the [BaleOutboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeOut">Balereplaces the value of the [BaleDateTimeOut] field.</param>
-	''' <param name="strBaleUserModified">Balereplaces the value of the [BaleUserModified] field.</param>
-	''' <param name="dtBaleModifiedDateTime">Balereplaces the value of the [BaleModifiedDateTime] field.</param>
-	''' <param name="strBaleComment">Balereplaces the value of the [BaleComment] field.</param>
-	''' <param name="blnBaleOnSite">Balereplaces the value of the [BaleOnSite] field.</param>
-	''' <param name="blnBaleInactive">Balereplaces the value of the [BaleInactive] field.</param>
-	''' <param name="blnBaleAssignmentError">Balereplaces the value of the [BaleAssignmentError] field.</param>
-	''' <param name="blnBaleRFUpdate">Balereplaces the value of the [BaleRFUpdate] field.</param>
-	''' <param name="blnBaleRFUpdateError">Balereplaces the value of the [BaleRFUpdateError] field.</param>
-	''' <param name="blnBaleGPSUpdateError">Balereplaces the value of the [BaleGPSUpdateError] field.</param>
-	''' <param name="lngBaleLastRFTXNo">Balereplaces the value of the [BaleLastRFTXNo] field.</param>
-	''' <param name="lngBalePreviousRFTXNo">Balereplaces the value of the [BalePreviousRFTXNo] field.</param>
-	''' <param name="blnBaleSyncRFDevice">Balereplaces the value of the [BaleSyncRFDevice] field.</param>
-	''' <param name="blnBaleMark">Balereplaces the value of the [BaleMark] field.</param>
+    ''' <param name="lngBaleID">The [BaleID] of the row to update; it is not changed.</param>
+	''' <param name="strBaleRFiDNo">Replaces the value of the [BaleRFiDNo] field.</param>
+	''' <param name="strBaleDeviceCodeLast">Replaces the value of the [BaleDeviceCodeLast] field.</param>
+	''' <param name="dtBaleDateTimeLast">Replaces the value of the [BaleDateTimeLast] field.</param>
+	''' <param name="strBaleSite">Replaces the value of the [BaleSite] field.</param>
+	''' <param name="strBaleDeviceCodePrevious">Replaces the value of the [BaleDeviceCodePrevious] field.</param>
+	''' <param name="strBaleTagNo">Replaces the value of the [BaleTagNo] field.</param>
+	''' <param name="decBaleGPSLatitude">Replaces the value of the [BaleGPSLatitude] field.</param>
+	''' <param name="decBaleGPDLongitude">Replaces the value of the [BaleGPDLongitude] field.</param>
+	''' <param name="strBaleDirection">Replaces the value of the [BaleDirection] field.</param>
+	''' <param name="strBaleLotNo">Replaces the value of the [BaleLotNo] field.</param>
+	''' <param name="strBaleSeason">Replaces the value of the [BaleSeason] field.</param>
+	''' <param name="strBaleARGTStatus">Replaces the value of the [BaleARGTStatus] field.</param>
+	''' <param name="strBaleARGTLevel">Replaces the value of the [BaleARGTLevel] field.</param>
+	''' <param name="strBaleInboundDocketNo">Replaces the value of the [BaleInboundDocketNo] field.</param>
+	''' <param name="strBaleInboundDocketType">Replaces the value of the [BaleInboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeIn">Replaces the value of the [BaleDateTimeIn] field.</param>
+	''' <param name="strBaleOutBoundDocketNo">Replaces the value of the [BaleOutBoundDocketNo] field.</param>
+	''' <param name="strBaleOutboundDocketType">Replaces the value of the [BaleOutboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeOut">Replaces the value of the [BaleDateTimeOut] field.</param>
+	''' <param name="strBaleUserModified">Replaces the value of the [BaleUserModified] field.</param>
+	''' <param name="dtBaleModifiedDateTime">Replaces the value of the [BaleModifiedDateTime] field.</param>
+	''' <param name="strBaleComment">Replaces the value of the [BaleComment] field.</param>
+	''' <param name="blnBaleOnSite">Replaces the value of the [BaleOnSite] field.</param>
+	''' <param name="blnBaleInactive">Replaces the value of the [BaleInactive] field.</param>
+	''' <param name="blnBaleAssignmentError">Replaces the value of the [BaleAssignmentError] field.</param>
+	''' <param name="blnBaleRFUpdate">Replaces the value of the [BaleRFUpdate] field.</param>
+	''' <param name="blnBaleRFUpdateError">Replaces the value of the [BaleRFUpdateError] field.</param>
+	''' <param name="blnBaleGPSUpdateError">Replaces the value of the [BaleGPSUpdateError] field.</param>
+	''' <param name="lngBaleLastRFTXNo">Replaces the value of the [BaleLastRFTXNo] field.</param>
+	''' <param name="lngBalePreviousRFTXNo">Replaces the value of the [BalePreviousRFTXNo] field.</param>
+	''' <param name="blnBaleSyncRFDevice">Replaces the value of the [BaleSyncRFDevice] field.</param>
+	''' <param name="blnBaleMark">Replaces the value of the [BaleMark] field.</param>
     Friend Shared Sub Update( _
         ByVal lngBaleID As Long, _
         ByVal strBaleRFiDNo As String, _
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class clsDbhBale
 
     ''' <summary>Updates a record in the table.</summary>
     ''' <param name="lngBaleID">Pk.</param>
-    ''' <param name="aspParams">SqlParameter array created by AddFieldValue calls.</param>
+    ''' <param name="aspParams">One SqlParameter per column to set, named "@" and the column name.</param>
     Friend Shared Sub Update( _
         ByVal lngBaleID As Long, _
         ByVal ParamArray aspParams() As SqlParameter)
@@ -289,39 +289,39 @@ Partial Friend NotInheritable Class clsDbhBale
 
     ''' <summary>Updates a record in the table.</summary>
     ''' <param name="scConnection">SQL Connection to the database.</param>
-    ''' <param name="lngBaleID">Balereplaces the value of the [BaleID] field.</param>
-	''' <param name="strBaleRFiDNo">Balereplaces the value of the [BaleRFiDNo] field.</param>
-	''' <param name="strBaleDeviceCodeLast">Balereplaces the value of the [BaleDeviceCodeLast] field.</param>
-	''' <param name="dtBaleDateTimeLast">Balereplaces the value of the [BaleDateTimeLast] field.</param>
-	''' <param name="strBaleSite">Balereplaces the value of the [BaleSite] field.</param>
-	''' <param name="strBaleDeviceCodePrevious">Balereplaces the value of the [BaleDeviceCodePrevious] field.</param>
-	''' <param name="strBaleTagNo">Balereplaces the value of the [BaleTagNo] field.</param>
-	''' <param name="decBaleGPSLatitude">Balereplaces the value of the [BaleGPSLatitude] field.</param>
-	''' <param name="decBaleGPDLongitude">Balereplaces the value of the [BaleGPDLongitude] field.</param>
-	''' <param name="strBaleDirection">Balereplaces the value of the [BaleDirection] field.</param>
-	''' <param name="strBaleLotNo">Balereplaces the value of the [BaleLotNo] field.</param>
-	''' <param name="strBaleSeason">Balereplaces the value of the [BaleSeason] field.</param>
-	''' <param name="strBaleARGTStatus">Balereplaces the value of the [BaleARGTStatus] field.</param>
-	''' <param name="strBaleARGTLevel">Balereplaces the value of the [BaleARGTLevel] field.</param>
-	''' <param name="strBaleInboundDocketNo">Balereplaces the value of the [BaleInboundDocketNo] field.</param>
-	''' <param name="strBaleInboundDocketType">Balereplaces the value of the [BaleInboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeIn">Balereplaces the value of the [BaleDateTimeIn] field.</param>
-	''' <param name="strBaleOutBoundDocketNo">Balereplaces the value of the [BaleOutBoundDocketNo] field.</param>
-	''' <param name="strBaleOutboundDocketType">Balereplaces the value of the [BaleOutboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeOut">Balereplaces the value of the [BaleDateTimeOut] field.</param>
-	''' <param name="strBaleUserModified">Balereplaces the value of the [BaleUserModified] field.</param>
-	''' <param name="dtBaleModifiedDateTime">Balereplaces the value of the [BaleModifiedDateTime] field.</param>
-	''' <param name="strBaleComment">Balereplaces the value of the [BaleComment] field.</param>
-	''' <param name="blnBaleOnSite">Balereplaces the value of the [BaleOnSite] field.</param>
-	''' <param name="blnBaleInactive">Balereplaces the value of the [BaleInactive] field.</param>
-	''' <param name="blnBaleAssignmentError">Balereplaces the value of the [BaleAssignmentError] field.</param>
-	''' <param name="blnBaleRFUpdate">Balereplaces the value of the [BaleRFUpdate] field.</param>
-	''' <param name="blnBaleRFUpdateError">Balereplaces the value of the [BaleRFUpdateError] field.</param>
-	''' <param name="blnBaleGPSUpdateError">Balereplaces the value of the [BaleGPSUpdateError] field.</param>
-	''' <param name="lngBaleLastRFTXNo">Balereplaces the value of the [BaleLastRFTXNo] field.</param>
-	''' <param name="lngBalePreviousRFTXNo">Balereplaces the value of the [BalePreviousRFTXNo] field.</param>
-	''' <param name="blnBaleSyncRFDevice">Balereplaces the value of the [BaleSyncRFDevice] field.</param>
-	''' <param name="blnBaleMark">Balereplaces the value of the [BaleMark] field.</param>
+    ''' <param name="lngBaleID">The [BaleID] of the row to update; it is not changed.</param>
+	''' <param name="strBaleRFiDNo">Replaces the value of the [BaleRFiDNo] field.</param>
+	''' <param name="strBaleDeviceCodeLast">Replaces the value of the [BaleDeviceCodeLast] field.</param>
+	''' <param name="dtBaleDateTimeLast">Replaces the value of the [BaleDateTimeLast] field.</param>
+	''' <param name="strBaleSite">Replaces the value of the [BaleSite] field.</param>
+	''' <param name="strBaleDeviceCodePrevious">Replaces the value of the [BaleDeviceCodePrevious] field.</param>
+	''' <param name="strBaleTagNo">Replaces the value of the [BaleTagNo] field.</param>
+	''' <param name="decBaleGPSLatitude">Replaces the value of the [BaleGPSLatitude] field.</param>
+	''' <param name="decBaleGPDLongitude">Replaces the value of the [BaleGPDLongitude] field.</param>
+	''' <param name="strBaleDirection">Replaces the value of the [BaleDirection] field.</param>
+	''' <param name="strBaleLotNo">Replaces the value of the [BaleLotNo] field.</param>
+	''' <param name="strBaleSeason">Replaces the value of the [BaleSeason] field.</param>
+	''' <param name="strBaleARGTStatus">Replaces the value of the [BaleARGTStatus] field.</param>
+	''' <param name="strBaleARGTLevel">Replaces the value of the [BaleARGTLevel] field.</param>
+	''' <param name="strBaleInboundDocketNo">Replaces the value of the [BaleInboundDocketNo] field.</param>
+	''' <param name="strBaleInboundDocketType">Replaces the value of the [BaleInboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeIn">Replaces the value of the [BaleDateTimeIn] field.</param>
+	''' <param name="strBaleOutBoundDocketNo">Replaces the value of the [BaleOutBoundDocketNo] field.</param>
+	''' <param name="strBaleOutboundDocketType">Replaces the value of the [BaleOutboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeOut">Replaces the value of the [BaleDateTimeOut] field.</param>
+	''' <param name="strBaleUserModified">Replaces the value of the [BaleUserModified] field.</param>
+	''' <param name="dtBaleModifiedDateTime">Replaces the value of the [BaleModifiedDateTime] field.</param>
+	''' <param name="strBaleComment">Replaces the value of the [BaleComment] field.</param>
+	''' <param name="blnBaleOnSite">Replaces the value of the [BaleOnSite] field.</param>
+	''' <param name="blnBaleInactive">Replaces the value of the [BaleInactive] field.</param>
+	''' <param name="blnBaleAssignmentError">Replaces the value of the [BaleAssignmentError] field.</param>
+	''' <param name="blnBaleRFUpdate">Replaces the value of the [BaleRFUpdate] field.</param>
+	''' <param name="blnBaleRFUpdateError">Replaces the value of the [BaleRFUpdateError] field.</param>
+	''' <param name="blnBaleGPSUpdateError">Replaces the value of the [BaleGPSUpdateError] field.</param>
+	''' <param name="lngBaleLastRFTXNo">Replaces the value of the [BaleLastRFTXNo] field.</param>
+	''' <param name="lngBalePreviousRFTXNo">Replaces the value of the [BalePreviousRFTXNo] field.</param>
+	''' <param name="blnBaleSyncRFDevice">Replaces the value of the [BaleSyncRFDevice] field.</param>
+	''' <param name="blnBaleMark">Replaces the value of the [BaleMark] field.</param>
     Friend Shared Sub Update( _
         ByVal scConnection As SqlConnection, _
         ByVal lngBaleID As Long, _
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class clsDbhBale
     ''' <summary>Updates a record in the table.</summary>
     ''' <param name="scConnection">SQL Connection to the database.</param>
     ''' <param name="lngBaleID">Pk.</param>
-    ''' <param name="aspParams">SqlParameter array created by AddFieldValue calls.</param>
+    ''' <param name="aspParams">One SqlParameter per column to set, named "@" and the column name.</param>
     Friend Shared Sub Update( _
         ByVal scConnection As SqlConnection, _
         ByVal lngBaleID As Long, _
@@ -534,39 +534,39 @@ Partial Friend NotInheritable Class clsDbhBale
     ''' <summary>Updates a record in the table.</summary>
     ''' <param name="scConnection">SQL Connection to the database.</param>
     ''' <param name="stTransaction">SQL Transaction (or Nothing if none).</param>
-    ''' <param name="lngBaleID">Balereplaces the value of the [BaleID] field.</param>
-	''' <param name="strBaleRFiDNo">Balereplaces the value of the [BaleRFiDNo] field.</param>
-	''' <param name="strBaleDeviceCodeLast">Balereplaces the value of the [BaleDeviceCodeLast] field.</param>
-	''' <param name="dtBaleDateTimeLast">Balereplaces the value of the [BaleDateTimeLast] field.</param>
-	''' <param name="strBaleSite">Balereplaces the value of the [BaleSite] field.</param>
-	''' <param name="strBaleDeviceCodePrevious">Balereplaces the value of the [BaleDeviceCodePrevious] field.</param>
-	''' <param name="strBaleTagNo">Balereplaces the value of the [BaleTagNo] field.</param>
-	''' <param name="decBaleGPSLatitude">Balereplaces the value of the [BaleGPSLatitude] field.</param>
-	''' <param name="decBaleGPDLongitude">Balereplaces the value of the [BaleGPDLongitude] field.</param>
-	''' <param name="strBaleDirection">Balereplaces the value of the [BaleDirection] field.</param>
-	''' <param name="strBaleLotNo">Balereplaces the value of the [BaleLotNo] field.</param>
-	''' <param name="strBaleSeason">Balereplaces the value of the [BaleSeason] field.</param>
-	''' <param name="strBaleARGTStatus">Balereplaces the value of the [BaleARGTStatus] field.</param>
-	''' <param name="strBaleARGTLevel">Balereplaces the value of the [BaleARGTLevel] field.</param>
-	''' <param name="strBaleInboundDocketNo">Balereplaces the value of the [BaleInboundDocketNo] field.</param>
-	''' <param name="strBaleInboundDocketType">Balereplaces the value of the [BaleInboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeIn">Balereplaces the value of the [BaleDateTimeIn] field.</param>
-	''' <param name="strBaleOutBoundDocketNo">Balereplaces the value of the [BaleOutBoundDocketNo] field.</param>
-	''' <param name="strBaleOutboundDocketType">Balereplaces the value of the [BaleOutboundDocketType] field.</param>
-	''' <param name="dtBaleDateTimeOut">Balereplaces the value of the [BaleDateTimeOut] field.</param>
-	''' <param name="strBaleUserModified">Balereplaces the value of the [BaleUserModified] field.</param>
-	''' <param name="dtBaleModifiedDateTime">Balereplaces the value of the [BaleModifiedDateTime] field.</param>
-	''' <param name="strBaleComment">Balereplaces the value of the [BaleComment] field.</param>
-	''' <param name="blnBaleOnSite">Balereplaces the value of the [BaleOnSite] field.</param>
-	''' <param name="blnBaleInactive">Balereplaces the value of the [BaleInactive] field.</param>
-	''' <param name="blnBaleAssignmentError">Balereplaces the value of the [BaleAssignmentError] field.</param>
-	''' <param name="blnBaleRFUpdate">Balereplaces the value of the [BaleRFUpdate] field.</param>
-	''' <param name="blnBaleRFUpdateError">Balereplaces the value of the [BaleRFUpdateError] field.</param>
-	''' <param name="blnBaleGPSUpdateError">Balereplaces the value of the [BaleGPSUpdateError] field.</param>
-	''' <param name="lngBaleLastRFTXNo">Balereplaces the value of the [BaleLastRFTXNo] field.</param>
-	''' <param name="lngBalePreviousRFTXNo">Balereplaces the value of the [BalePreviousRFTXNo] field.</param>
-	''' <param name="blnBaleSyncRFDevice">Balereplaces the value of the [BaleSyncRFDevice] field.</param>
-	''' <param name="blnBaleMark">Balereplaces the value of the [BaleMark] field.</param>
+    ''' <param name="lngBaleID">The [BaleID] of the row to update; it is not changed.</param>
+	''' <param name="strBaleRFiDNo">Replaces the value of the [BaleRFiDNo] field.</param>
+	''' <param name="strBaleDeviceCodeLast">Replaces the value of the [BaleDeviceCodeLast] field.</param>
+	''' <param name="dtBaleDateTimeLast">Replaces the value of the [BaleDateTimeLast] field.</param>
+	''' <param name="strBaleSite">Replaces the value of the [BaleSite] field.</param>
+	''' <param name="strBaleDeviceCodePrevious">Replaces the value of the [BaleDeviceCodePrevious] field.</param>
+	''' <param name="strBaleTagNo">Replaces the value of the [BaleTagNo] field.</param>
+	''' <param name="decBaleGPSLatitude">Replaces the value of the [BaleGPSLatitude] field.</param>
+	''' <param name="decBaleGPDLongitude">Replaces the value of the [BaleGPDLongitude] field.</param>
+	''' <param name="strBaleDirection">Replaces the value of the [BaleDirection] field.</param>
+	''' <param name="strBaleLotNo">Replaces the value of the [BaleLotNo] field.</param>
+	''' <param name="strBaleSeason">Replaces the value of the [BaleSeason] field.</param>
+	''' <param name="strBaleARGTStatus">Replaces the value of the [BaleARGTStatus] field.</param>
+	''' <param name="strBaleARGTLevel">Replaces the value of the [BaleARGTLevel] field.</param>
+	''' <param name="strBaleInboundDocketNo">Replaces the value of the [BaleInboundDocketNo] field.</param>
+	''' <param name="strBaleInboundDocketType">Replaces the value of the [BaleInboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeIn">Replaces the value of the [BaleDateTimeIn] field.</param>
+	''' <param name="strBaleOutBoundDocketNo">Replaces the value of the [BaleOutBoundDocketNo] field.</param>
+	''' <param name="strBaleOutboundDocketType">Replaces the value of the [BaleOutboundDocketType] field.</param>
+	''' <param name="dtBaleDateTimeOut">Replaces the value of the [BaleDateTimeOut] field.</param>
+	''' <param name="strBaleUserModified">Replaces the value of the [BaleUserModified] field.</param>
+	''' <param name="dtBaleModifiedDateTime">Replaces the value of the [BaleModifiedDateTime] field.</param>
+	''' <param name="strBaleComment">Replaces the value of the [BaleComment] field.</param>
+	''' <param name="blnBaleOnSite">Replaces the value of the [BaleOnSite] field.</param>
+	''' <param name="blnBaleInactive">Replaces the value of the [BaleInactive] field.</param>
+	''' <param name="blnBaleAssignmentError">Replaces the value of the [BaleAssignmentError] field.</param>
+	''' <param name="blnBaleRFUpdate">Replaces the value of the [BaleRFUpdate] field.</param>
+	''' <param name="blnBaleRFUpdateError">Replaces the value of the [BaleRFUpdateError] field.</param>
+	''' <param name="blnBaleGPSUpdateError">Replaces the value of the [BaleGPSUpdateError] field.</param>
+	''' <param name="lngBaleLastRFTXNo">Replaces the value of the [BaleLastRFTXNo] field.</param>
+	''' <param name="lngBalePreviousRFTXNo">Replaces the value of the [BalePreviousRFTXNo] field.</param>
+	''' <param name="blnBaleSyncRFDevice">Replaces the value of the [BaleSyncRFDevice] field.</param>
+	''' <param name="blnBaleMark">Replaces the value of the [BaleMark] field.</param>
     Friend Shared Sub Update( _
         ByVal scConnection As SqlConnection, _
         ByVal stTransaction As SqlTransaction, _

@@ -7,10 +7,10 @@ Partial Friend NotInheritable Class clsDbhBuffer
         Dim sdrData As SqlClient.SqlDataReader
         Dim scCommand As SqlClient.SqlCommand
         Dim dteBuffer As Date
-        Dim intReturn As Integer
+        Dim intReturnTimer As Integer
 
         'Return timer
-        intReturn = CInt(clsDbhConfiguration.GetValue("ReturnTimer"))
+        intReturnTimer = CInt(clsDbhConfiguration.GetValue("ReturnTimer"))
 
         'SQL Command
         Dim strSQL As String = "SELECT TOP (1) BufferID, BufferCreated, BufferDirection FROM hBuffer WHERE (BufferRFID = @BufferRFID) " & _
@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class clsDbhBuffer
         Dim tsBuffer As TimeSpan = Now - dteBuffer
 
         'Is valid?
-        If tsBuffer.TotalMinutes >= intReturn Then
+        If tsBuffer.TotalMinutes >= intReturnTimer Then
             ' ReturnTimer is in minutes: with 10, a bale buffered 9.5 minutes ago is returning,
             ' one buffered exactly 10 minutes ago is not.
             blnReturning = False

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class clsDbhDevice
 
 #End Region ' Enumerations
 
-#Region " Methods Private Shared "
+#Region " Methods Friend Shared "
 
     ''' <summary>Deletes the device.</summary>
     ''' <param name="scConnection">The SqlConnection to be used.</param>
@@ -225,11 +225,7 @@ Partial Friend NotInheritable Class clsDbhDevice
         Return intReturn
     End Function
 
-#End Region ' Methods Private Shared
-
-#Region " Methods Friend Shared "
-
-    ''' <summary>Gets the direction of the RFID device (IN or OUT).</summary>
+    ''' <summary>Gets the direction of the RFID device (I or O).</summary>
     ''' <param name="scConnection">The SqlConnection to be used.</param>
     ''' <param name="strDeviceIPAddress">The IP address of the device.</param>
     ''' <returns>The direction of the device.</returns>

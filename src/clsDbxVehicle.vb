@@ -7,11 +7,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' Insert a record into the table "xVehicle".
     ''' </summary>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     ''' <returns>Returns a new GUID for field [VehicleID] [uniqueidentifier] NOT NULL.</returns>
@@ -113,11 +113,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' </summary>
     ''' <param name="guidVehicleID">Data for the new primary key field [VehicleID] [uniqueidentifier] PRIMARY KEY NOT NULL.</param>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     Friend Overloads Shared Sub Insert(ByVal guidVehicleID As Guid, ByVal dtVehicleDate As Nullable(Of DateTime), ByVal strVehicleRego As String, ByVal strVehicleDriver As String, ByVal strVehicleCarrierNo As String, ByVal strVehicleCarrierName As String, ByVal strVehicleEntryNo As String, ByVal strVehicleRFiDConverted As String, ByVal blnVehicleIsPrinted As Nullable(Of Boolean))
@@ -200,11 +200,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' </summary>
     ''' <param name="scConnection">An open SqlConnection to use.</param>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     ''' <returns>Returns a new GUID for field [VehicleID] [uniqueidentifier] NOT NULL.</returns>
@@ -286,11 +286,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' <param name="scConnection">An open SqlConnection to use.</param>
     ''' <param name="guidVehicleID">Data for the new primary key field [VehicleID] [uniqueidentifier] PRIMARY KEY NOT NULL.</param>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal guidVehicleID As Guid, ByVal dtVehicleDate As Nullable(Of DateTime), ByVal strVehicleRego As String, ByVal strVehicleDriver As String, ByVal strVehicleCarrierNo As String, ByVal strVehicleCarrierName As String, ByVal strVehicleEntryNo As String, ByVal strVehicleRFiDConverted As String, ByVal blnVehicleIsPrinted As Nullable(Of Boolean))
@@ -365,11 +365,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' <param name="scConnection">An open SqlConnection to use.</param>
     ''' <param name="stTransaction">An existing SqlTransaction to use.</param>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     ''' <returns>Returns a new GUID for field [VehicleID] [uniqueidentifier] NOT NULL.</returns>
@@ -455,11 +455,11 @@ Partial Friend NotInheritable Class clsDbxVehicle
     ''' <param name="stTransaction">An existing SqlTransaction to use.</param>
     ''' <param name="guidVehicleID">Data for the new primary key field [VehicleID] [uniqueidentifier] PRIMARY KEY NOT NULL.</param>
     ''' <param name="dtVehicleDate">Input data to be saved to field [VehicleDate] [datetime] NULL.</param>
-    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](50) NULL.</param>
-    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](255) NULL.</param>
-    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](50) NULL.</param>
+    ''' <param name="strVehicleRego">Input data to be saved to field [VehicleRego] [nvarchar](20) NULL.</param>
+    ''' <param name="strVehicleDriver">Input data to be saved to field [VehicleDriver] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierNo">Input data to be saved to field [VehicleCarrierNo] [nvarchar](100) NULL.</param>
+    ''' <param name="strVehicleCarrierName">Input data to be saved to field [VehicleCarrierName] [nvarchar](500) NULL.</param>
+    ''' <param name="strVehicleEntryNo">Input data to be saved to field [VehicleEntryNo] [nvarchar](500) NULL.</param>
     ''' <param name="strVehicleRFiDConverted">Input data to be saved to field [VehicleRFiDConverted] [nvarchar](500) NULL.</param>
     ''' <param name="blnVehicleIsPrinted">Input data to be saved to field [VehicleIsPrinted] [bit] NULL.</param>
     Friend Overloads Shared Sub Insert(ByVal scConnection As SqlConnection, ByVal stTransaction As SqlTransaction, ByVal guidVehicleID As Guid, ByVal dtVehicleDate As Nullable(Of DateTime), ByVal strVehicleRego As String, ByVal strVehicleDriver As String, ByVal strVehicleCarrierNo As String, ByVal strVehicleCarrierName As String, ByVal strVehicleEntryNo As String, ByVal strVehicleRFiDConverted As String, ByVal blnVehicleIsPrinted As Nullable(Of Boolean))
