@@ -10,8 +10,8 @@ Public Class clsCSVFormat
         strFilePath = inFilePath.Trim
         ' Makes sure the target folder exists before any write; setFilePath does not do this. A bare
         ' file name is written in the working folder.
-        Dim direct As String = Path.GetDirectoryName(strFilePath)
-        If direct <> "" AndAlso Not Directory.Exists(direct) Then Directory.CreateDirectory(direct)
+        Dim strDirectory As String = Path.GetDirectoryName(strFilePath)
+        If strDirectory <> "" AndAlso Not Directory.Exists(strDirectory) Then Directory.CreateDirectory(strDirectory)
     End Sub
 
     Public Sub setFilePath(ByVal infilepath As String)
@@ -23,7 +23,6 @@ Public Class clsCSVFormat
         Dim sw As StreamWriter = Nothing
         Try
 
-            Dim dr As DataRow = dsDataToExport.Tables(0).NewRow
             Dim maxcols As Integer = dsDataToExport.Tables(0).Columns.Count
             Dim currentCol As Integer = 0
             ' Retries the delete up to 100 times, one second apart, and stops as soon as the file
@@ -86,7 +85,6 @@ Public Class clsCSVFormat
 
         Try
 
-            Dim dr As DataRow = dsDataToExport.Tables(0).NewRow
             Dim maxcols As Integer = dsDataToExport.Tables(0).Columns.Count
             Dim currentCol As Integer = 0
             ' In append mode the existing file and its rows are kept, and no second header is

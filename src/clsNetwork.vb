@@ -14,18 +14,17 @@ Public Class clsNetwork
     ''' AA-BB-CC-DD-EE-FF, or an empty string when SendARP fails (the host did not answer).
     ''' </summary>
     Public Shared Function GetMAC(ByVal IPAddress As String) As String
-            Dim ipDeet As System.Net.IPAddress = System.Net.IPAddress.Parse(IPAddress)
+            Dim objIPAddress As System.Net.IPAddress = System.Net.IPAddress.Parse(IPAddress)
 
             ' macA(6) declares indexes 0 to 6, so the buffer is 7 bytes and macAddrLen starts at 7
             ' until SendARP lowers it.
             Dim macA(6) As Byte
-            Dim macAddrLen As Integer = CType(macA.Length, Integer)
+            Dim macAddrLen As Integer = macA.Length
             ' IPAddress.Address throws for an IPv6 address, so only IPv4 strings can be resolved
             ' here.
-            If SendARP(CType(ipDeet.Address, UInt32), 0, CType(macA, Byte()), macAddrLen) <> 0 Then Return ""
+            If SendARP(CType(objIPAddress.Address, UInt32), 0, macA, macAddrLen) <> 0 Then Return ""
             ' Only the macAddrLen bytes reported by SendARP are formatted.
-            Dim str As String = System.BitConverter.ToString(CType(macA, Byte()), 0, macAddrLen)
-            GetMAC = str.ToString
+            GetMAC = System.BitConverter.ToString(macA, 0, macAddrLen)
     End Function
     ''' <summary>
     ''' Returns Nothing if the host name lookup throws.
@@ -44,12 +43,12 @@ Public Class clsNetwork
         Return Dns.GetHostEntry(strIPAddress).HostName
     End Function
     Public Shared Function GetMachineIPAddress() As String
-        Dim strHostName As String, IPAddress As String
+        Dim strHostName As String
         Dim strIPAddress As String = ""
-        Dim strIPAddressLastSegment As String = ""
-        Dim bolWholeSegment As Boolean = False
+        Dim strIPAddressDigits As String = ""
+        Dim bolAllDigits As Boolean = False
         Dim intIPAddressCounter As Integer
-        Dim intIPAddressLength As Integer
+        Dim intCharIndex As Integer
         Dim arrIPAddresses() As System.Net.IPAddress
 
         Try
@@ -58,22 +57,20 @@ Public Class clsNetwork
 
             For intIPAddressCounter = 0 To arrIPAddresses.Length - 1
 
-                strIPAddressLastSegment = arrIPAddresses(intIPAddressCounter).ToString
-                strIPAddressLastSegment = Replace(strIPAddressLastSegment, ".", "")
-                bolWholeSegment = True
+                strIPAddressDigits = arrIPAddresses(intIPAddressCounter).ToString
+                strIPAddressDigits = Replace(strIPAddressDigits, ".", "")
+                bolAllDigits = True
 
-                For intIPAddressLength = 0 To strIPAddressLastSegment.Length - 1
-                    If Not IsNumeric(Mid(strIPAddressLastSegment, intIPAddressLength + 1, 1)) Then bolWholeSegment = False : Exit For
+                For intCharIndex = 0 To strIPAddressDigits.Length - 1
+                    If Not IsNumeric(Mid(strIPAddressDigits, intCharIndex + 1, 1)) Then bolAllDigits = False : Exit For
                 Next
 
-                If bolWholeSegment Then Exit For
+                If bolAllDigits Then Exit For
 
             Next
 
             ' Resolves the host again and relies on the same address order as the loop above.
-            IPAddress = Dns.GetHostAddresses(strHostName)(intIPAddressCounter).ToString
-
-            strIPAddress = IPAddress
+            strIPAddress = Dns.GetHostAddresses(strHostName)(intIPAddressCounter).ToString
 
         Catch ex As Exception
         End Try

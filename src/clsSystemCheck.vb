@@ -72,7 +72,7 @@ Public Class clsSystemCheck
         Dim dsDevices As DataSet
         Dim dtDevices As DataTable
         Dim ReaderNumber As String = ""
-        Dim strDeviceID As String
+        Dim strDeviceIPAddress As String
         Dim strMACAddress As String
 
         dsDevices = clsDbhDevice.GetDataSet
@@ -83,29 +83,29 @@ Public Class clsSystemCheck
         For intDeviceCounter As Integer = 0 To dtDevices.Rows.Count - 1
             Dim strReaderName As String
             If intDeviceCounter = 0 Then strError = ""
-            strDeviceID = CStr(dtDevices.Rows(intDeviceCounter).Item("DeviceIPAddress"))
-            If My.Computer.Network.Ping(strDeviceID) Then
+            strDeviceIPAddress = CStr(dtDevices.Rows(intDeviceCounter).Item("DeviceIPAddress"))
+            If My.Computer.Network.Ping(strDeviceIPAddress) Then
                 Try
                     ReaderNumber = CStr(dtDevices.Rows(intDeviceCounter).Item("DeviceCode"))
 
-                    nsAlienRFID2.ConnectAndLogin(strDeviceID, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
+                    nsAlienRFID2.ConnectAndLogin(strDeviceIPAddress, 23, clsAppConfigSettings.ReadSetting("ReaderUserName"), clsAppConfigSettings.ReadSetting("ReaderPassword"))
                     strReaderName = nsAlienRFID2.ReaderName
                     ReaderNumber = nsAlienRFID2.ReaderNumber
-                    strMACAddress = clsNetwork.GetMAC(strDeviceID)
+                    strMACAddress = clsNetwork.GetMAC(strDeviceIPAddress)
 
                     If strMACAddress = dtDevices.Rows(intDeviceCounter).Item("DeviceMACAddress") Then
                         'Device already updated
                     ElseIf clsDbhDevice.GetID(strMACAddress) = guiEmptyID Then
                         'New Device
-                        clsDbhDevice.Insert(strReaderName, strDeviceID, CInt(ReaderNumber), strMACAddress, "alien", "password", "", "", Now, True, True, 0, 0)
+                        clsDbhDevice.Insert(strReaderName, strDeviceIPAddress, CInt(ReaderNumber), strMACAddress, "alien", "password", "", "", Now, True, True, 0, 0)
 
-                        strError = strError + "Detected new reader at IP " + strDeviceID
+                        strError = strError + "Detected new reader at IP " + strDeviceIPAddress
 
                     Else
                         'Change in device IP Address
                         strError = strError + "Reader Number " + ReaderNumber + "IP address updated." + vbNewLine
 
-                        clsDbhDevice.UpdateIPAddress(strDeviceID, strMACAddress)
+                        clsDbhDevice.UpdateIPAddress(strDeviceIPAddress, strMACAddress)
 
                     End If
 

@@ -88,7 +88,7 @@ Public Class clsWebService
     ''' ToUniversalTime treats a Local or Unspecified date as local time and leaves a Utc date
     ''' unchanged.
     ''' </summary>
-    Public Function Insert(ByVal strRFiD As String, intBatchID As Long, strDeviceCode As String, dtDateTime As Date, _
+    Public Function Insert(ByVal strRFiD As String, lngBatchID As Long, strDeviceCode As String, dtDateTime As Date, _
                     decGPSLatitude As Decimal, decGPSLongitude As Decimal, intDirection As Direction, strTagNo As String, _
                     strRegoNumber As String, ByRef strErr As String) As Boolean
         Try
@@ -96,7 +96,7 @@ Public Class clsWebService
             wsBaleTag = New au.com.elrovio.mail.BaleTag
 
             wsBaleTag.RFIDNo = strRFiD
-            wsBaleTag.BatchID = intBatchID
+            wsBaleTag.BatchID = lngBatchID
             wsBaleTag.DeviceCode = strDeviceCode
             wsBaleTag.DateTime = dtDateTime.ToUniversalTime
             wsBaleTag.GPSLatitude = decGPSLatitude

@@ -24,7 +24,7 @@ Module mdlApplication
         While strData.Length > 0
             Dim Hexascii As String
             ' Each character becomes its character code in hex, so "AB" gives "4142".
-            Hexascii = Hex(Asc(strData.Substring(0, 1).ToString()))
+            Hexascii = Hex(Asc(strData.Substring(0, 1)))
             strHex = strHex & Hexascii
             strData = strData.Substring(1, strData.Length - 1)
         End While

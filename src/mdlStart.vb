@@ -57,8 +57,8 @@ Module mdlStart
 
         Dim blnFound As Boolean = False
 
-        Dim pDempColl() As Process = Process.GetProcesses()
-        For Each pCurrentProc As Process In pDempColl
+        Dim pProcessColl() As Process = Process.GetProcesses()
+        For Each pCurrentProc As Process In pProcessColl
             'Get the process name; a process that has ended since the list was taken is skipped...
             Try
                 If (pCurrentProc.ProcessName = Process.GetCurrentProcess().ProcessName) And _
@@ -84,7 +84,7 @@ Module mdlStart
         'database that are forwared to the class specific to the
         'table.  This is checking if the columns exist from the schema.
 
-        Dim shouldRejoinDatabase As Boolean = False
+        Dim blnUpdateSchema As Boolean = False
         ' ****** Change BuildNumber using .vb/ProjectProperties/ApplicationAssemblyInfo
         Dim strNewVersion As String = Application.ProductVersion
         Dim strCurVersion As String = Nothing
@@ -93,23 +93,23 @@ Module mdlStart
 
             strCurVersion = clsDbhConfiguration.GetValue("Database Version")
             If String.IsNullOrEmpty(strCurVersion) Then
-                shouldRejoinDatabase = True
+                blnUpdateSchema = True
             Else
                 ' Versions compare part by part (1.2.10 is lower than 1.3.0). A version stored as
                 ' digits only cannot be read, so the update runs and stores it anew.
                 If New Version(strCurVersion) < New Version(strNewVersion) Then
-                    shouldRejoinDatabase = True
+                    blnUpdateSchema = True
                 End If
             End If
         Catch ex As Exception
             ' this is a nasty piece of code
             ' if an error occurs, version was not set yet, it'll try the update anyways
-            shouldRejoinDatabase = True
+            blnUpdateSchema = True
         End Try
 
         ' Each table is created before its columns are added. hBuffer is not created here and must
         ' already exist.
-        If shouldRejoinDatabase Then
+        If blnUpdateSchema Then
             SQLAddFieldToTable("hBuffer", "BufferIsSent", DataType._Bit)
             SQLAddFieldToTable("hBuffer", "BufferSentDateTime", DataType._DateTime)
 

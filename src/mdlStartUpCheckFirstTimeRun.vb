@@ -177,10 +177,10 @@ Module mdlStartUpCheckFirstTimeRun
     Public Function CreateDatabaseForSingle(ByRef ErrorMessage As String) As Boolean
 
         Dim bln As Boolean = True
-        Dim strSQL, strSQLCheck As String
+        Dim strSQL, strConnection As String
 
         strSQL = ""
-        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=master;Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
+        strConnection = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=master;Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
 
         Try
 
@@ -195,7 +195,7 @@ Module mdlStartUpCheckFirstTimeRun
                 strSQL = strSQL.Replace(g_strPresetDBFilePath, gStrDBFilePath)
                 strSQL = strSQL.Replace(g_strPresetDBLogPath, gStrDBLogPath)
 
-                SQLHelper.ExecuteNonQuery(strSQLCheck, CommandType.Text, strSQL)
+                SQLHelper.ExecuteNonQuery(strConnection, CommandType.Text, strSQL)
 
             Else
                 bln = False
@@ -220,9 +220,9 @@ Module mdlStartUpCheckFirstTimeRun
                                             ByVal strPass As String) As Boolean
 
         Dim bln As Boolean = True
-        Dim strSQL, strSQLCheck As String
+        Dim strSQL, strConnection As String
 
-        strSQLCheck = "Data Source=" + strServer + ";Initial Catalog=master;Persist Security Info=True;User ID=" + strUser + ";Password=" + strPass
+        strConnection = "Data Source=" + strServer + ";Initial Catalog=master;Persist Security Info=True;User ID=" + strUser + ";Password=" + strPass
         strSQL = ""
 
         Try
@@ -238,7 +238,7 @@ Module mdlStartUpCheckFirstTimeRun
                 ' logical and physical file names too.
                 strSQL = strSQL.Replace(gStrDatabaseName, strDBName)
 
-                SQLHelper.ExecuteNonQuery(strSQLCheck, CommandType.Text, strSQL)
+                SQLHelper.ExecuteNonQuery(strConnection, CommandType.Text, strSQL)
 
             Else
                 bln = False
@@ -263,9 +263,9 @@ Module mdlStartUpCheckFirstTimeRun
     Public Function CreateTablesForSingle(ByRef ErrorMessage As String, ByRef ConnectionString As String) As Boolean
 
         Dim bln As Boolean = True
-        Dim strSQL, strSQLCheck As String
+        Dim strSQL, strConnection As String
 
-        strSQLCheck = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=" + gStrDatabaseName + ";Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
+        strConnection = "Data Source=" + Environment.MachineName + "\CYROFEN;Initial Catalog=" + gStrDatabaseName + ";Persist Security Info=True;User ID=sa;Password=" + gStrSAPassword
         strSQL = ""
 
         Try
@@ -273,10 +273,10 @@ Module mdlStartUpCheckFirstTimeRun
             strSQL = GetFileContents(gStrCreateTableFilePath)
             If strSQL.Length > 0 Then
 
-                ' Chnage necessary words for file path
+                ' GO batch separators become line breaks, so the script runs as one batch
                 strSQL = strSQL.Replace("GO", vbNewLine)
-                SQLHelper.ExecuteNonQuery(strSQLCheck, CommandType.Text, strSQL)
-                ConnectionString = strSQLCheck
+                SQLHelper.ExecuteNonQuery(strConnection, CommandType.Text, strSQL)
+                ConnectionString = strConnection
 
             Else
                 bln = False
@@ -302,9 +302,9 @@ Module mdlStartUpCheckFirstTimeRun
                                             ByVal strPass As String) As Boolean
 
         Dim bln As Boolean = True
-        Dim strSQL, strSQLCheck As String
+        Dim strSQL, strConnection As String
 
-        strSQLCheck = "Data Source=" + strServer + ";Initial Catalog=" + strDBName + ";Persist Security Info=True;User ID=" + strUser + ";Password=" + strPass
+        strConnection = "Data Source=" + strServer + ";Initial Catalog=" + strDBName + ";Persist Security Info=True;User ID=" + strUser + ";Password=" + strPass
         strSQL = ""
 
         Try
@@ -312,10 +312,10 @@ Module mdlStartUpCheckFirstTimeRun
             strSQL = GetFileContents(gStrCreateTableFilePath)
             If strSQL.Length > 0 Then
 
-                ' Chnage necessary words for file path
+                ' GO batch separators become line breaks, so the script runs as one batch
                 strSQL = strSQL.Replace("GO", vbNewLine)
-                SQLHelper.ExecuteNonQuery(strSQLCheck, CommandType.Text, strSQL)
-                ConnectionString = strSQLCheck
+                SQLHelper.ExecuteNonQuery(strConnection, CommandType.Text, strSQL)
+                ConnectionString = strConnection
 
             Else
                 bln = False
