@@ -53,33 +53,33 @@ Public Class frmBartenderLabels
 
     Private Sub frmBartenderLabels_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim strStorageArea As String
+        Dim strLabelFormatPath As String
 
         If m_strLabelFormat = "LabelFormat1" Then
-            strStorageArea = clsAppConfigSettings.ReadSetting("LabelFormat1")
+            strLabelFormatPath = clsAppConfigSettings.ReadSetting("LabelFormat1")
             ' A null or empty stored value is written back as an empty string. The text box gets
             ' the same value either way.
-            If String.IsNullOrEmpty(strStorageArea) = True Then
-                Me.txtLabelFormat1.Text = strStorageArea
+            If String.IsNullOrEmpty(strLabelFormatPath) = True Then
+                Me.txtLabelFormat1.Text = strLabelFormatPath
                 clsAppConfigSettings.WriteSetting("LabelFormat1", "")
             Else
-                Me.txtLabelFormat1.Text = strStorageArea
+                Me.txtLabelFormat1.Text = strLabelFormatPath
             End If
         ElseIf m_strLabelFormat = "LabelFormat2" Then
-            strStorageArea = clsAppConfigSettings.ReadSetting("LabelFormat2")
-            If String.IsNullOrEmpty(strStorageArea) = True Then
-                Me.txtLabelFormat1.Text = strStorageArea
+            strLabelFormatPath = clsAppConfigSettings.ReadSetting("LabelFormat2")
+            If String.IsNullOrEmpty(strLabelFormatPath) = True Then
+                Me.txtLabelFormat1.Text = strLabelFormatPath
                 clsAppConfigSettings.WriteSetting("LabelFormat2", "")
             Else
-                Me.txtLabelFormat1.Text = strStorageArea
+                Me.txtLabelFormat1.Text = strLabelFormatPath
             End If
         ElseIf m_strLabelFormat = "Vehicles" Then
-            strStorageArea = clsAppConfigSettings.ReadSetting("VehiclesFormat")
-            If String.IsNullOrEmpty(strStorageArea) = True Then
-                Me.txtLabelFormat1.Text = strStorageArea
+            strLabelFormatPath = clsAppConfigSettings.ReadSetting("VehiclesFormat")
+            If String.IsNullOrEmpty(strLabelFormatPath) = True Then
+                Me.txtLabelFormat1.Text = strLabelFormatPath
                 clsAppConfigSettings.WriteSetting("VehiclesFormat", "")
             Else
-                Me.txtLabelFormat1.Text = strStorageArea
+                Me.txtLabelFormat1.Text = strLabelFormatPath
             End If
         End If
 
@@ -107,7 +107,7 @@ Public Class frmBartenderLabels
     Private Sub Populate_cmbPrinters()
 
         ' Declare variables.
-        Dim dsn As DataSet = New DataSet
+        Dim dsPrinters As DataSet = New DataSet
         Dim tbl As DataTable = New DataTable
         ' Create the "Name" column and add it to the table.
         Dim col0 As DataColumn = New DataColumn("Name", Type.GetType("System.String"))
@@ -117,37 +117,37 @@ Public Class frmBartenderLabels
         ' One row per installed printer. With none installed, the list stays empty.
         For Each PrinterName As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters
             row = tbl.NewRow
-            row("Name") = PrinterName.ToString
+            row("Name") = PrinterName
             tbl.Rows.Add(row)
 
         Next
 
-        dsn.Tables.Add(tbl)
+        dsPrinters.Tables.Add(tbl)
 
-        Me.cmbPrinters.DataSource = dsn
+        Me.cmbPrinters.DataSource = dsPrinters
         Me.cmbPrinters.DisplayMember = "Name"
         Me.cmbPrinters.ValueMember = "Name"
         Me.cmbPrinters.DataBind()
 
         ' This runs after DataBind, so the saved printer name is applied over the bound list.
         If m_strLabelFormat = "LabelFormat1" Then
-            Dim strStorageUnit As String
+            Dim strPrinterName As String
 
-            strStorageUnit = clsAppConfigSettings.ReadSetting("LabelPrinter1")
+            strPrinterName = clsAppConfigSettings.ReadSetting("LabelPrinter1")
 
-            Me.cmbPrinters.Text = strStorageUnit
+            Me.cmbPrinters.Text = strPrinterName
         ElseIf m_strLabelFormat = "LabelFormat2" Then
-            Dim strStorageUnit As String
+            Dim strPrinterName As String
 
-            strStorageUnit = clsAppConfigSettings.ReadSetting("LabelPrinter2")
+            strPrinterName = clsAppConfigSettings.ReadSetting("LabelPrinter2")
 
-            Me.cmbPrinters.Text = strStorageUnit
+            Me.cmbPrinters.Text = strPrinterName
         ElseIf m_strLabelFormat = "Vehicles" Then
-            Dim strStorageUnit As String
+            Dim strPrinterName As String
 
-            strStorageUnit = clsAppConfigSettings.ReadSetting("VehiclesPrinter")
+            strPrinterName = clsAppConfigSettings.ReadSetting("VehiclesPrinter")
 
-            Me.cmbPrinters.Text = strStorageUnit
+            Me.cmbPrinters.Text = strPrinterName
         End If
 
     End Sub

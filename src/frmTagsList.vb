@@ -178,9 +178,9 @@ Public Class frmTagsList
     Private Sub btnPrintLabels_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintLabels.Click
         Dim webService = New clsWebService
         Dim dsToUPload As DataSet
-        Dim g_strStsMessage As String = ""
+        Dim strErr As String = ""
         Dim cBartenderCommand As New clsBartenderCommand
-        Dim m_tagid As Guid
+        Dim guidTagID As Guid
         Dim devicedefault As String
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -207,13 +207,13 @@ Public Class frmTagsList
 
                 ' UpdateRFiD is passed the tag number, its code and the default device.
                 For index As Integer = 0 To dsToUPload.Tables(0).Rows.Count - 1
-                    m_tagid = If(dsToUPload.Tables(0).Rows(index).Item("TagID") Is Nothing, Nothing, CType(dsToUPload.Tables(0).Rows(index).Item("TagID"), Guid))
+                    guidTagID = CType(dsToUPload.Tables(0).Rows(index).Item("TagID"), Guid)
                     Dim tagno = CType(dsToUPload.Tables(0).Rows(index).Item("TagTagNo"), String)
                     Dim tagrfid = CType(dsToUPload.Tables(0).Rows(index).Item("TagRFiD"), String)
                     ' A tag is flagged TagSentToNav only when its own update call succeeds. A
                     ' failure leaves that tag unflagged and the loop carries on.
-                    If webService.UpdateRFiD(tagno, tagrfid, devicedefault, "", g_strStsMessage) = True Then
-                        clsDbhTag.Update(m_tagid, New SqlParameter("@TagSentToNav", True))
+                    If webService.UpdateRFiD(tagno, tagrfid, devicedefault, "", strErr) = True Then
+                        clsDbhTag.Update(guidTagID, New SqlParameter("@TagSentToNav", True))
                     End If
                 Next
                 Me.lblStatus.Text = "Upload complete..."
@@ -264,13 +264,13 @@ Public Class frmTagsList
         dt.Columns.Add(dcQuantity)
 
         Dim dr As DataRow
-        Dim m_tagid As Guid
+        Dim guidTagID As Guid
         Dim intCount As Integer = 0
         For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In dg.Rows
             ' A row is printed only when its Select cell reads exactly "True".
             If row.Cells("Select").Text = "True" Then
                 dr = dt.NewRow
-                m_tagid = If(row.Cells("TagID").Value Is Nothing, Nothing, CType(row.Cells("TagID").Value, Guid))
+                guidTagID = CType(row.Cells("TagID").Value, Guid)
                 dr("GrowerNo") = row.Cells("TagGrowerNo").Value
                 dr("LotNo") = row.Cells("TagLotNo").Value
                 dr("TagNo") = row.Cells("TagTagNo").Value
@@ -299,7 +299,7 @@ Public Class frmTagsList
                 dt.Rows.Add(dr)
                 ' The code is saved back to the tag before the CSV is written. Tags that already
                 ' had a code are rewritten with the same value.
-                clsDbhTag.Update(m_tagid, New SqlParameter("@TagRFiD", strRFiD))
+                clsDbhTag.Update(guidTagID, New SqlParameter("@TagRFiD", strRFiD))
             End If
         Next
         ds.Tables.Add(dt)

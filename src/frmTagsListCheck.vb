@@ -252,7 +252,7 @@ Public Class frmTagsListCheck
         dg.DisplayLayout.Bands(0).Columns("TagSentToNav").Header.Caption = "Navision"
 
     End Sub
-    Private Sub frmTagsList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTagsListCheck_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Initialise
         dtFrom.Value = New Date(Now.Year, Now.Month, 1)
         dtTo.Value = Now
@@ -276,14 +276,14 @@ Public Class frmTagsListCheck
     Private Sub btnCheckNavision_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckNavision.Click
         'Initialise
         Dim objWebservice As New clsWebService
-        Dim strReturnData As String = ""
-        Dim strDeviceID As String
+        Dim strErr As String = ""
+        Dim strDeviceName As String
         Dim guidTagID As Guid
         Dim strTagTagNo As String
-        Dim strTRFiD As String
+        Dim strTagRFiD As String
 
-        ' The device ID is read once and used for every tag in the loop.
-        strDeviceID = clsDbhDevice.GetDefault
+        ' The default reader's name is read once and used for every tag in the loop.
+        strDeviceName = clsDbhDevice.GetDefault
 
         'Code
         Try
@@ -295,10 +295,10 @@ Public Class frmTagsListCheck
                 If row.Cells("Select").Text = "True" Then
                     guidTagID = row.Cells("TagID").Value
                     strTagTagNo = row.Cells("TagTagNo").Value
-                    strTRFiD = row.Cells("TagRFiD").Value
+                    strTagRFiD = row.Cells("TagRFiD").Value
                     ' A tag is marked TagSentToNav only when the web service returns True. Failed
                     ' tags stay unmarked, keep their red colour and can be sent again.
-                    If objWebservice.UpdateRFiD(strTagTagNo, strTRFiD, strDeviceID, "", strReturnData) = True Then
+                    If objWebservice.UpdateRFiD(strTagTagNo, strTagRFiD, strDeviceName, "", strErr) = True Then
                         'Update
                         clsDbhTag.Update(guidTagID, New SqlClient.SqlParameter("@TagSentToNav", True))
                     End If
