@@ -37,7 +37,7 @@ Public Class DatabaseTests
     Public Sub Configuration_InsertReadAndUpdate()
         NewDatabase()
         Assert.Null(clsDbhConfiguration.GetValue("ReturnTimer"))
-        clsDbhConfiguration.Insert("ReturnTimer", CInt("10"), "Rescan Timer in minutes")
+        clsDbhConfiguration.Insert("ReturnTimer", "10", "Rescan Timer in minutes")
         Assert.Equal("10", clsDbhConfiguration.GetValue("ReturnTimer"))
         clsDbhConfiguration.Update("ReturnTimer", New SqlParameter("@ConfigurationValue", 20))
         Assert.Equal("20", clsDbhConfiguration.GetValue("ReturnTimer"))

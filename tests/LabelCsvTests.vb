@@ -80,22 +80,22 @@ Public Class LabelCsvTests
 
     ''' <summary>Writes the table as the first sheet of an .xlsx file, header row first, values as inline strings.</summary>
     Friend Shared Sub WriteXlsx(ByVal strPath As String, ByVal dt As DataTable)
-        Dim strRows As New Text.StringBuilder
+        Dim sbRows As New Text.StringBuilder
         Dim lstRows As New List(Of Object())({dt.Columns.Cast(Of DataColumn).Select(Function(c) CObj(c.ColumnName)).ToArray})
         lstRows.AddRange(dt.Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray))
         For Each objRow As Object() In lstRows
-            strRows.Append("<row>")
+            sbRows.Append("<row>")
             For Each objValue As Object In objRow
-                strRows.Append("<c t=""inlineStr""><is><t>" & Security.SecurityElement.Escape(CStr(objValue)) & "</t></is></c>")
+                sbRows.Append("<c t=""inlineStr""><is><t>" & Security.SecurityElement.Escape(CStr(objValue)) & "</t></is></c>")
             Next
-            strRows.Append("</row>")
+            sbRows.Append("</row>")
         Next
         Dim dicParts As New Dictionary(Of String, String) From {
             {"[Content_Types].xml", "<Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/xl/workbook.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.sheet.main+xml""/><Override PartName=""/xl/worksheets/sheet1.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.worksheet+xml""/></Types>"},
             {"_rels/.rels", "<Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""xl/workbook.xml""/></Relationships>"},
             {"xl/workbook.xml", "<workbook xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main"" xmlns:r=""http://schemas.openxmlformats.org/officeDocument/2006/relationships""><sheets><sheet name=""Tags"" sheetId=""1"" r:id=""rId1""/></sheets></workbook>"},
             {"xl/_rels/workbook.xml.rels", "<Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet"" Target=""worksheets/sheet1.xml""/></Relationships>"},
-            {"xl/worksheets/sheet1.xml", "<worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><sheetData>" & strRows.ToString & "</sheetData></worksheet>"}}
+            {"xl/worksheets/sheet1.xml", "<worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><sheetData>" & sbRows.ToString & "</sheetData></worksheet>"}}
         Using zip As ZipArchive = ZipFile.Open(strPath, ZipArchiveMode.Create)
             For Each kvPart As KeyValuePair(Of String, String) In dicParts
                 Using sw As New StreamWriter(zip.CreateEntry(kvPart.Key).Open())

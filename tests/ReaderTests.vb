@@ -4,19 +4,15 @@ Public Class ReaderTests
     ' 127.0.0.1 has no ARP entry, so GetMAC finds no MAC.
     Private Const LoopbackMAC As String = ""
 
-    Private Shared Function SystemCheck(ByRef strError As String) As Boolean
-        Return clsSystemCheck.SystemCheck(strError)
-    End Function
-
     <Fact>
     Public Sub SystemCheck_KnownReaderPassesAndEmptyTableFails()
         NewDatabase()
         Dim strError As String = ""
-        Assert.False(SystemCheck(strError))
+        Assert.False(clsSystemCheck.SystemCheck(strError))
         Assert.Equal("No device logged in system", strError)
 
         clsDbhDevice.Insert("Reader One", "127.0.0.1", 1, LoopbackMAC, "alien", "password", "", "I", Now, True, True, 0, 0)
-        Assert.True(SystemCheck(strError))
+        Assert.True(clsSystemCheck.SystemCheck(strError))
         Assert.Equal("", strError)
     End Sub
 
@@ -25,7 +21,7 @@ Public Class ReaderTests
         NewDatabase()
         clsDbhDevice.Insert("Old reader", "127.0.0.1", 1, "AA-BB-CC-DD-EE-FF", "alien", "password", "", "I", Now, True, True, 0, 0)
         Dim strError As String = ""
-        Assert.False(SystemCheck(strError))
+        Assert.False(clsSystemCheck.SystemCheck(strError))
         Assert.Equal("Detected new reader at IP 127.0.0.1", strError)
         Dim row As DataRow = Query("SELECT DeviceName, DeviceIPAddress, DeviceCode FROM hDevice WHERE DeviceMACAddress = '" & LoopbackMAC & "'")(0)
         Assert.Equal({"Reader One", "127.0.0.1", "1"}, {CStr(row(0)), CStr(row(1)), CStr(row(2))})
@@ -37,7 +33,7 @@ Public Class ReaderTests
         clsDbhDevice.Insert("Reader Two", "127.0.0.2", 2, "AA-BB-CC-DD-EE-FF", "alien", "password", "", "O", Now, True, True, 0, 0)
         clsDbhDevice.Insert("Moved reader", "127.0.0.3", 3, LoopbackMAC, "alien", "password", "", "I", Now, True, False, 0, 0)
         Dim strError As String = ""
-        Assert.False(SystemCheck(strError))
+        Assert.False(clsSystemCheck.SystemCheck(strError))
         Assert.Equal("Reader Number 2IP address updated." & vbNewLine & "Can not connect to reader number 3", strError)
         Assert.Equal("127.0.0.2", Query("SELECT DeviceIPAddress FROM hDevice WHERE DeviceCode = 3")(0)(0))
     End Sub

@@ -5,7 +5,7 @@ Public Class StartUpTests
     Private Shared Sub ReadSetUpSettings()
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         GetType(mdlStart).GetMethod("GetDatabaseSetUpSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
-        ' Both editions create the database the script names; start each test without it.
+        ' The single edition, and the schema test, create the database the script names; start each test without it.
         SqlConnection.ClearAllPools()
         File.Delete(Path.Combine(RunFolder, "sql", gStrDatabaseName & ".db"))
     End Sub
@@ -68,7 +68,7 @@ Public Class StartUpTests
         NewDatabase()
         Dim strTags() As String = {"E200 3411 B802 0113 0000 " & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper, "E200 3411 B802 0113 0001 " & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper}
         Dim strRFiDs() As String = strTags.Select(Function(t) t.Replace(" ", "")).ToArray
-        clsDbhDevice.Insert("Reader One", "127.0.0.1", 1, "00-00-00-00-00-00-00", "alien", "password", "", "I", Now, True, True, 0, 0)
+        clsDbhDevice.Insert("Reader One", "127.0.0.1", 1, "00-00-00-00-00-00", "alien", "password", "", "I", Now, True, True, 0, 0)
         ' The import worker keeps polling after the form closes: an hour's delay keeps it out of later tests.
         clsDbhConfiguration.Insert("DelayTimer", "3600", " Delay Timer in seconds - import file to copy.")
         ImportTags("T60", "T61")
@@ -111,7 +111,7 @@ Public Class StartUpTests
     <Fact>
     Public Sub ReaderScreen_ShowsReaderTwoBesideItsAntennasAndSyncsEverySavedHour()
         NewDatabase()
-        clsDbhDevice.Insert("Reader Two", "127.0.0.2", 2, "00-00-00-00-00-00-00", "alien", "password", "", "O", Now, True, True, 0, 0)
+        clsDbhDevice.Insert("Reader Two", "127.0.0.2", 2, "00-00-00-00-00-00", "alien", "password", "", "O", Now, True, True, 0, 0)
         clsDbhConfiguration.Insert("SyncARGTTimer", "1", "Sync ARGT Timer - in number of hours")
         clsDbhConfiguration.Insert("DelayTimer", "3600", " Delay Timer in seconds - import file to copy.")
         Using frm As New frmMainReader_V2

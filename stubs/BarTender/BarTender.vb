@@ -1,7 +1,6 @@
 ' Stand-in for BarTender (label printing program): takes /F="format" /P /X, reads a plain text format
 ' (Data=<csv>, Printer=<name>, Label=<text with {Field}>) and "prints" one line per CSV row to <csv folder>/Printed/.
 Imports System.IO
-Imports System.Linq
 
 Module BarTender
     Function Main(args As String()) As Integer

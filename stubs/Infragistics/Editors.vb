@@ -25,13 +25,13 @@ End Namespace
 Namespace Infragistics.Win.Misc
     Public Class UltraLabel
         Inherits Label
-        Private mApp As New Appearance
+        Private mAppearance As New Appearance
         Public Property Appearance As Appearance
             Get
-                Return mApp
+                Return mAppearance
             End Get
             Set(v As Appearance)
-                mApp = v
+                mAppearance = v
                 v.ApplyTo(Me)
                 TextAlign = v.Alignment
             End Set
@@ -52,7 +52,7 @@ Namespace Infragistics.Win.UltraWinSchedule
     Public Class UltraCalendarCombo
         Inherits DateTimePicker
         Implements ISupportInitialize
-        Private mApp As New Appearance
+        Private mAppearance As New Appearance
         Public ReadOnly Property DateButtons As New List(Of CalendarCombo.DateButton)
         Public Property NonAutoSizeHeight As Integer
 
@@ -62,10 +62,10 @@ Namespace Infragistics.Win.UltraWinSchedule
 
         Public Property Appearance As Appearance
             Get
-                Return mApp
+                Return mAppearance
             End Get
             Set(v As Appearance)
-                mApp = v
+                mAppearance = v
                 v.ApplyTo(Me)
             End Set
         End Property

@@ -97,7 +97,7 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGridBand
         Public ReadOnly Property Columns As New ColumnsCollection
         Friend ReadOnly Order As New List(Of UltraGridColumn)
-        Friend G As DataGridView
+        Friend Grid As DataGridView
 
         Friend Sub Reset(t As DataTable)
             Columns.Clear()
@@ -111,8 +111,8 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
 
         Friend Function GridColumn(key As String) As DataGridViewColumn
-            If G IsNot Nothing Then
-                For Each c As DataGridViewColumn In G.Columns
+            If Grid IsNot Nothing Then
+                For Each c As DataGridViewColumn In Grid.Columns
                     If String.Equals(c.DataPropertyName, key, StringComparison.OrdinalIgnoreCase) Then Return c
                 Next
             End If
@@ -124,9 +124,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 Dim c = GridColumn(Order(i).Key)
                 If c Is Nothing Then Continue For
                 Try
-                    c.DisplayIndex = G.Columns.Count + i ' Mono: puts it after all the others
+                    c.DisplayIndex = Grid.Columns.Count + i ' Mono: puts it after all the others
                 Catch ex As ArgumentOutOfRangeException
-                    c.DisplayIndex = Math.Min(i, G.Columns.Count - 1) ' .NET shifts the others itself
+                    c.DisplayIndex = Math.Min(i, Grid.Columns.Count - 1) ' .NET shifts the others itself
                 End Try
             Next
         End Sub
@@ -266,7 +266,7 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraGrid
         Inherits UserControl
         Implements ISupportInitialize
-        Private ReadOnly G As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False}
+        Private ReadOnly Grid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False}
         Private ReadOnly Cache As New Dictionary(Of DataRow, UltraGridRow)
         Private Src As Object, Table As DataTable, Busy As Boolean, LastRow As Integer = -1
         Public ReadOnly Property DisplayLayout As New UltraGridLayout
@@ -275,15 +275,15 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event AfterRowActivate(sender As Object, e As EventArgs)
 
         Public Sub New()
-            DisplayLayout.Bands(0).G = G
-            Controls.Add(G)
-            AddHandler G.DataError, Sub(s, e) e.ThrowException = False
-            AddHandler G.CellFormatting, AddressOf FormatCell
-            AddHandler G.CurrentCellChanged, AddressOf CurrentCellChanged
-            AddHandler G.DataBindingComplete, Sub(s, e) DisplayLayout.Bands(0).ApplyAll()
-            AddHandler G.CurrentCellDirtyStateChanged,
+            DisplayLayout.Bands(0).Grid = Grid
+            Controls.Add(Grid)
+            AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
+            AddHandler Grid.CellFormatting, AddressOf FormatCell
+            AddHandler Grid.CurrentCellChanged, AddressOf CurrentCellChanged
+            AddHandler Grid.DataBindingComplete, Sub(s, e) DisplayLayout.Bands(0).ApplyAll()
+            AddHandler Grid.CurrentCellDirtyStateChanged,
                 Sub(s, e)
-                    If G.IsCurrentCellDirty AndAlso TypeOf G.CurrentCell Is DataGridViewCheckBoxCell Then G.CommitEdit(DataGridViewDataErrorContexts.Commit)
+                    If Grid.IsCurrentCellDirty AndAlso TypeOf Grid.CurrentCell Is DataGridViewCheckBoxCell Then Grid.CommitEdit(DataGridViewDataErrorContexts.Commit)
                 End Sub
         End Sub
 
@@ -315,17 +315,17 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Property ActiveRow As UltraGridRow
             Get
-                Dim v = If(G.CurrentRow Is Nothing, Nothing, TryCast(G.CurrentRow.DataBoundItem, DataRowView))
+                Dim v = If(Grid.CurrentRow Is Nothing, Nothing, TryCast(Grid.CurrentRow.DataBoundItem, DataRowView))
                 Return If(v Is Nothing, Nothing, RowOf(v.Row))
             End Get
             Set(r As UltraGridRow)
                 If r Is Nothing Then
-                    G.CurrentCell = Nothing
-                    G.ClearSelection()
+                    Grid.CurrentCell = Nothing
+                    Grid.ClearSelection()
                 Else
                     Dim i = Rows.IndexOf(r)
-                    For Each c As DataGridViewCell In G.Rows(i).Cells
-                        If c.Visible Then G.CurrentCell = c : Exit For
+                    For Each c As DataGridViewCell In Grid.Rows(i).Cells
+                        If c.Visible Then Grid.CurrentCell = c : Exit For
                     Next
                 End If
             End Set
@@ -347,9 +347,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 Cache.Clear()
                 LastRow = -1
                 DisplayLayout.Bands(0).Reset(Table)
-                G.DataSource = Nothing
+                Grid.DataSource = Nothing
                 ApplyLayout()
-                G.DataSource = Table
+                Grid.DataSource = Table
                 DisplayLayout.Bands(0).ApplyAll()
                 If Table IsNot Nothing Then RaiseEvent InitializeLayout(Me, New InitializeLayoutEventArgs)
                 ApplyLayout()
@@ -359,31 +359,31 @@ Namespace Infragistics.Win.UltraWinGrid
             Finally
                 Busy = False
             End Try
-            G.Invalidate()
+            Grid.Invalidate()
         End Sub
 
         Private Sub ApplyLayout()
-            Dim o = DisplayLayout.Override, s = G.DefaultCellStyle
-            If Not DisplayLayout.Appearance.BackColor.IsEmpty Then G.BackgroundColor = DisplayLayout.Appearance.BackColor
+            Dim o = DisplayLayout.Override, s = Grid.DefaultCellStyle
+            If Not DisplayLayout.Appearance.BackColor.IsEmpty Then Grid.BackgroundColor = DisplayLayout.Appearance.BackColor
             If Not o.RowAppearance.BackColor.IsEmpty Then s.BackColor = o.RowAppearance.BackColor
             If Not o.RowAppearance.ForeColor.IsEmpty Then s.ForeColor = o.RowAppearance.ForeColor
             If Not o.ActiveRowAppearance.BackColor.IsEmpty Then s.SelectionBackColor = o.ActiveRowAppearance.BackColor
             If Not o.ActiveRowAppearance.ForeColor.IsEmpty Then s.SelectionForeColor = o.ActiveRowAppearance.ForeColor
-            G.RowHeadersVisible = o.RowSelectors <> DefaultableBoolean.False
-            G.SelectionMode = If(o.CellClickAction = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
-            G.AutoSizeColumnsMode = If(DisplayLayout.AutoFitStyle = AutoFitStyle.ResizeAllColumns, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
+            Grid.RowHeadersVisible = o.RowSelectors <> DefaultableBoolean.False
+            Grid.SelectionMode = If(o.CellClickAction = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
+            Grid.AutoSizeColumnsMode = If(DisplayLayout.AutoFitStyle = AutoFitStyle.ResizeAllColumns, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
         End Sub
 
         Private Sub FormatCell(s As Object, e As DataGridViewCellFormattingEventArgs)
-            If e.RowIndex < 0 OrElse e.RowIndex >= G.Rows.Count Then Return
-            Dim v = TryCast(G.Rows(e.RowIndex).DataBoundItem, DataRowView), r As UltraGridRow = Nothing
+            If e.RowIndex < 0 OrElse e.RowIndex >= Grid.Rows.Count Then Return
+            Dim v = TryCast(Grid.Rows(e.RowIndex).DataBoundItem, DataRowView), r As UltraGridRow = Nothing
             If v Is Nothing OrElse Not Cache.TryGetValue(v.Row, r) Then Return
             If Not r.Appearance.ForeColor.IsEmpty Then e.CellStyle.ForeColor = r.Appearance.ForeColor
             If Not r.Appearance.BackColor.IsEmpty Then e.CellStyle.BackColor = r.Appearance.BackColor
         End Sub
 
         Private Sub CurrentCellChanged(s As Object, e As EventArgs)
-            Dim i = If(G.CurrentCell Is Nothing, -1, G.CurrentCell.RowIndex)
+            Dim i = If(Grid.CurrentCell Is Nothing, -1, Grid.CurrentCell.RowIndex)
             If i = LastRow Then Return
             LastRow = i
             If i < 0 OrElse Busy Then Return

@@ -5,7 +5,7 @@ Imports System.Net
 Imports System.Text
 
 Module RFIDIntegration
-    ReadOnly S As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
+    ReadOnly Soap As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
     ReadOnly CU As XNamespace = "urn:microsoft-dynamics-schemas/codeunit/RFIDIntegration"
     ReadOnly BT As XNamespace = "urn:microsoft-dynamics-nav/xmlports/BaleTag"
     ReadOnly SB As XNamespace = "urn:microsoft-dynamics-nav/xmlports/SyncBale"
@@ -33,7 +33,7 @@ Module RFIDIntegration
                 body = Fault("soap:Server", ex.Message) : code = 500
             End Try
             Dim b = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?>" &
-                New XElement(S + "Envelope", New XAttribute(XNamespace.Xmlns + "soap", S), New XElement(S + "Body", body)).ToString(SaveOptions.DisableFormatting))
+                New XElement(Soap + "Envelope", New XAttribute(XNamespace.Xmlns + "soap", Soap), New XElement(Soap + "Body", body)).ToString(SaveOptions.DisableFormatting))
             c.Response.StatusCode = code
             c.Response.ContentType = "text/xml; charset=utf-8"
             c.Response.ContentLength64 = b.Length
@@ -51,13 +51,13 @@ Module RFIDIntegration
 
     Function Fault(code As String, msg As String) As XElement
         Console.WriteLine("fault: " & msg)
-        Return New XElement(S + "Fault", New XElement("faultcode", code), New XElement("faultstring", msg), New XElement("detail"))
+        Return New XElement(Soap + "Fault", New XElement("faultcode", code), New XElement("faultstring", msg), New XElement("detail"))
     End Function
 
     Function Handle(rq As HttpListenerRequest) As XElement
         Dim req As XElement = Nothing
         Try
-            req = XDocument.Load(rq.InputStream).Root.Element(S + "Body").Elements().First()
+            req = XDocument.Load(rq.InputStream).Root.Element(Soap + "Body").Elements().First()
         Catch
             Throw New SoapFault("Request is not a SOAP 1.1 envelope")
         End Try

@@ -93,7 +93,7 @@ Class SqlErr
 End Class
 
 ' Reads TDS request data: RPC parameter type info and values, as SqlClient sends them.
-Class Rd
+Class TdsReader
     Public M As Byte(), P As Integer
     Sub New(m As Byte(), p As Integer)
         Me.M = m : Me.P = p
@@ -169,14 +169,14 @@ Class Rd
 End Class
 
 Class Col
-    Public Name As String, K As Char, Size As Byte = 4, Prec As Byte = 18, Scale As Byte
+    Public Name As String, Kind As Char, Size As Byte = 4, Prec As Byte = 18, Scale As Byte
 End Class
 
 ' One client connection: PRELOGIN, LOGIN7, SQL batches and sp_executesql RPCs.
 Class Session
     ReadOnly cl As TcpClient, ns As NetworkStream, o As New MemoryStream(), w As BinaryWriter
     Dim db As SqliteConnection
-    Shared ReadOnly Coll As Byte() = {9, 4, &HD0, 0, &H34} ' Latin1 CI_AS, sort id 52 (code page 1252)
+    Shared ReadOnly Collation As Byte() = {9, 4, &HD0, 0, &H34} ' Latin1 CI_AS, sort id 52 (code page 1252)
 
     Sub New(c As TcpClient)
         cl = c : cl.NoDelay = True : ns = c.GetStream() : w = New BinaryWriter(o)
@@ -259,10 +259,10 @@ Class Session
         w.Write(tok) : w.Write(CUShort(status)) : w.Write(CUShort(cmd)) : w.Write(count)
     End Sub
 
-    Sub ErrorTok(e As SqlErr, Optional cls As Byte = 16)
+    Sub ErrorTok(e As SqlErr, Optional severity As Byte = 16)
         Dim msg = If(e.Message.Length > 2000, e.Message.Substring(0, 2000), e.Message), srv = Environment.MachineName
         w.Write(CByte(&HAA)) : w.Write(CUShort(15 + 2 * (msg.Length + srv.Length)))
-        w.Write(e.Num) : w.Write(CByte(1)) : w.Write(cls)
+        w.Write(e.Num) : w.Write(CByte(1)) : w.Write(severity)
         w.Write(CUShort(msg.Length)) : Text(msg) : BStr(srv) : w.Write(CByte(0)) : w.Write(1)
     End Sub
 
@@ -280,7 +280,7 @@ Class Session
         db = OpenDb(file)
         db.CreateFunction(Of Object, String)("cnvdt", AddressOf Sql.CnvDt)
         EnvChange(1, Path.GetFileNameWithoutExtension(file), "master")
-        w.Write(New Byte() {&HE3, 8, 0, 7, 5}) : w.Write(Coll) : w.Write(CByte(0))
+        w.Write(New Byte() {&HE3, 8, 0, 7, 5}) : w.Write(Collation) : w.Write(CByte(0))
         Const pn = "Microsoft SQL Server"
         w.Write(CByte(&HAD)) : w.Write(CUShort(10 + 2 * pn.Length)) : w.Write(New Byte() {1, &H74, 0, 0, 4}) : BStr(pn) : w.Write(New Byte() {11, 0, 8, 52})
         EnvChange(4, BitConverter.ToInt32(m, 8).ToString(Inv), "4096")
@@ -289,7 +289,7 @@ Class Session
     End Function
 
     Sub Rpc(m As Byte())
-        Dim r As New Rd(m, BitConverter.ToInt32(m, 0)), vals As New List(Of Object)
+        Dim r As New TdsReader(m, BitConverter.ToInt32(m, 0)), vals As New List(Of Object)
         Dim ps As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         Try
             Dim nl = r.U16(), proc = If(nl = &HFFFF, If(r.U16() = 10, "sp_executesql", "#proc"), r.Str(nl))
@@ -382,14 +382,14 @@ Class Session
             Dim c = Sql.ColType(decl(i), rows, i)
             c.Name = r.GetName(i) : cols(i) = c
             w.Write(0) : w.Write(CUShort(1))
-            Select Case c.K
+            Select Case c.Kind
                 Case "i"c : w.Write(New Byte() {&H26, c.Size})
                 Case "b"c : w.Write(New Byte() {&H68, 1})
                 Case "f"c : w.Write(New Byte() {&H6D, 8})
                 Case "d"c : w.Write(New Byte() {&H6F, 8})
                 Case "g"c : w.Write(New Byte() {&H24, 16})
                 Case "n"c : w.Write(New Byte() {&H6C, 17, c.Prec, c.Scale})
-                Case Else : w.Write(CByte(&HE7)) : w.Write(CUShort(8000)) : w.Write(Coll)
+                Case Else : w.Write(CByte(&HE7)) : w.Write(CUShort(8000)) : w.Write(Collation)
             End Select
             BStr(c.Name)
         Next
@@ -398,10 +398,10 @@ Class Session
             For i = 0 To n - 1
                 Dim v = a(i), c = cols(i)
                 If v Is DBNull.Value Then
-                    If c.K = "s"c Then w.Write(CUShort(&HFFFF)) Else w.Write(CByte(0))
+                    If c.Kind = "s"c Then w.Write(CUShort(&HFFFF)) Else w.Write(CByte(0))
                     Continue For
                 End If
-                Select Case c.K
+                Select Case c.Kind
                     Case "i"c
                         w.Write(c.Size)
                         Select Case c.Size

@@ -35,7 +35,7 @@ Module Sql
         Return sb.ToString()
     End Function
 
-    Function Close(t As List(Of String), k As Integer) As Integer
+    Function MatchingParen(t As List(Of String), k As Integer) As Integer
         Dim d = 0
         For j = k To t.Count - 1
             If t(j) = "(" Then d += 1
@@ -68,14 +68,14 @@ Module Sql
             Dim u = t(i).ToUpperInvariant(), nx = If(i + 1 < t.Count, t(i + 1), ""), pv = If(i > 0, t(i - 1).ToUpperInvariant(), "")
             If u = "TOP" AndAlso (pv = "SELECT" OrElse pv = "DISTINCT") Then
                 If nx = "(" Then
-                    Dim j = Close(t, i + 1)
+                    Dim j = MatchingParen(t, i + 1)
                     limit = Join(t.GetRange(i + 2, j - i - 2)) : t.RemoveRange(i, j - i + 1)
                 Else
                     limit = nx : t.RemoveRange(i, 2)
                 End If
                 Continue While
             ElseIf u = "CONVERT" AndAlso nx = "(" Then
-                Dim j = Close(t, i + 1), c = TopComma(t, i + 2, j), c2 = TopComma(t, c + 1, j)
+                Dim j = MatchingParen(t, i + 1), c = TopComma(t, i + 2, j), c2 = TopComma(t, c + 1, j)
                 Dim ty = t.GetRange(i + 2, c - i - 2), rep As New List(Of String)
                 If Join(ty).ToUpperInvariant().Contains("DATE") Then
                     rep.AddRange({"cnvdt", "("}) : rep.AddRange(t.GetRange(c + 1, c2 - c - 1)) : rep.Add(")")
@@ -89,11 +89,11 @@ Module Sql
                 t(i) = "||"
             ElseIf ddl AndAlso i > 0 AndAlso Not {"(", ",", "ADD", "TABLE", "COLUMN"}.Contains(pv) Then
                 If (u = "NUMERIC" OrElse u = "DECIMAL") AndAlso nx = "(" Then
-                    Dim j = Close(t, i + 1)
+                    Dim j = MatchingParen(t, i + 1)
                     t(i) = "numeric_" & t(i + 2) & "_" & If(j > i + 3, t(i + 4), "0")
                     t.RemoveRange(i + 1, j - i)
                 ElseIf CharTypes.Contains(u) Then
-                    Dim j = If(nx = "(", Close(t, i + 1), i)
+                    Dim j = If(nx = "(", MatchingParen(t, i + 1), i)
                     t(i) = t(i).ToLowerInvariant()
                     t.InsertRange(j + 1, {"COLLATE", "NOCASE"})
                     i = j + 2
@@ -116,25 +116,25 @@ Module Sql
     Function ColType(decl As String, rows As List(Of Object()), i As Integer) As Col
         Dim m = Regex.Match(decl.ToLowerInvariant(), "^([a-z0-9]+?)(?:_(\d+)_(\d+))?$"), c As New Col
         Select Case m.Groups(1).Value
-            Case "int" : c.K = "i"c
-            Case "smallint" : c.K = "i"c : c.Size = 2
-            Case "tinyint" : c.K = "i"c : c.Size = 1
-            Case "bigint" : c.K = "i"c : c.Size = 8
-            Case "bit" : c.K = "b"c
-            Case "float", "real" : c.K = "f"c
-            Case "datetime", "smalldatetime", "date", "datetime2" : c.K = "d"c
-            Case "uniqueidentifier" : c.K = "g"c
+            Case "int" : c.Kind = "i"c
+            Case "smallint" : c.Kind = "i"c : c.Size = 2
+            Case "tinyint" : c.Kind = "i"c : c.Size = 1
+            Case "bigint" : c.Kind = "i"c : c.Size = 8
+            Case "bit" : c.Kind = "b"c
+            Case "float", "real" : c.Kind = "f"c
+            Case "datetime", "smalldatetime", "date", "datetime2" : c.Kind = "d"c
+            Case "uniqueidentifier" : c.Kind = "g"c
             Case "numeric", "decimal"
-                c.K = "n"c : c.Scale = 0
+                c.Kind = "n"c : c.Scale = 0
                 If m.Groups(2).Success Then c.Prec = CByte(m.Groups(2).Value) : c.Scale = CByte(m.Groups(3).Value)
-            Case "char", "varchar", "nchar", "nvarchar", "text", "ntext" : c.K = "s"c
+            Case "char", "varchar", "nchar", "nvarchar", "text", "ntext" : c.Kind = "s"c
             Case Else
                 Dim v = rows.Select(Function(a) a(i)).FirstOrDefault(Function(x) x IsNot DBNull.Value)
-                c.K = "i"c
+                c.Kind = "i"c
                 If rows.Any(Function(a) TypeOf a(i) Is Double) Then
-                    c.K = "f"c
+                    c.Kind = "f"c
                 ElseIf TypeOf v Is String Then
-                    c.K = If(Regex.IsMatch(v, "^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$"), "d"c, If(Regex.IsMatch(v, "^[0-9A-F]{8}(-[0-9A-F]{4}){3}-[0-9A-F]{12}$"), "g"c, "s"c))
+                    c.Kind = If(Regex.IsMatch(v, "^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$"), "d"c, If(Regex.IsMatch(v, "^[0-9A-F]{8}(-[0-9A-F]{4}){3}-[0-9A-F]{12}$"), "g"c, "s"c))
                 ElseIf rows.Any(Function(a) TypeOf a(i) Is Long AndAlso (CLng(a(i)) > Integer.MaxValue OrElse CLng(a(i)) < Integer.MinValue)) Then
                     c.Size = 8
                 End If

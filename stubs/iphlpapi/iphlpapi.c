@@ -1,5 +1,5 @@
 /* Stands in for Windows' iphlpapi.dll (SendARP only) under Mono on Linux, for clsNetwork.GetMAC.
-   This is the one non-VB file of the project: a native library that Mono's DllImport loads cannot be written in VB.
+   This is the one source file of the project not in VB: a native library that Mono's DllImport loads cannot be written in VB.
    SendARP answers from the kernel's ARP table (/proc/net/arp); an address with no complete entry gives
    ERROR_BAD_NET_NAME (67) and nothing is written, as on Windows. */
 #include <stdio.h>
