@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports AlienRFID2
+Imports nsAlienRFID2
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinGrid
 Imports System.IO.Ports
@@ -33,21 +33,21 @@ Partial Public Class frmMainReader_V2
             objTable = New DataTable
 
             If strLabelFormat = "VehicleLabelFormat" Then
-                Using sqlColn As New SqlClient.SqlConnection(g_strConnectionString)
+                Using scConnection As New SqlClient.SqlConnection(g_strConnectionString)
                     Dim objRowDbxVehicle As DataRow
-                    sqlColn.Open()
+                    scConnection.Open()
 
-                    objDataSet = clsDbxVehicle.GetDataSetLike(sqlColn, New SqlClient.SqlParameter("@VehicleIsPrinted", False))
+                    objDataSet = clsDbxVehicle.GetDataSetLike(scConnection, New SqlClient.SqlParameter("@VehicleIsPrinted", False))
                     ' The CSV is written first: if Write_csv fails, no row is marked printed, so
                     ' the vehicles are read again next time. It disposes objDataSet, whose rows
                     ' stay readable.
                     Write_csv(objDataSet)
 
                     For Each objRowDbxVehicle In objDataSet.Tables(0).Rows
-                        clsDbxVehicle.Update(sqlColn, objRowDbxVehicle.Item("VehicleID"), New SqlClient.SqlParameter("@VehicleIsPrinted", True))
+                        clsDbxVehicle.Update(scConnection, objRowDbxVehicle.Item("VehicleID"), New SqlClient.SqlParameter("@VehicleIsPrinted", True))
                     Next
 
-                    sqlColn.Close()
+                    scConnection.Close()
                 End Using
             Else
                 'Standard label format
@@ -78,14 +78,14 @@ Partial Public Class frmMainReader_V2
                 objTable.Columns.Add(objColumnQuantity)
 
                 Dim objRowDbxRFiD As DataRow
-                Dim intSourceID As System.Guid
+                Dim guidTagID As System.Guid
                 Dim intCount As Integer = 0
 
                 objDataSetTag = GetDataset()
 
                 For Each objRowDbxRFiD In objDataSetTag.Tables(0).Rows
                     objRow = objTable.NewRow
-                    intSourceID = objRowDbxRFiD.Item("TagID")
+                    guidTagID = objRowDbxRFiD.Item("TagID")
                     objRow.Item("GrowerNo") = objRowDbxRFiD.Item("TagGrowerNo")
                     objRow.Item("LotNo") = objRowDbxRFiD.Item("TagLotNo")
                     objRow.Item("TagNo") = objRowDbxRFiD.Item("TagTagNo")
@@ -93,18 +93,18 @@ Partial Public Class frmMainReader_V2
 
                     'Check to see if RFiD is already exist in database
                     'if not then create RFiD array to obtain a new pseudo barcode number
-                    Dim strwID As String
+                    Dim strLabelCount As String
                     Dim strRFiD As String
                     If String.IsNullOrEmpty(objRowDbxRFiD.Item("TagRFiD")) Then
                         ' Only the last three digits of the counter are kept, so row 7 gives "007"
                         ' and row 1007 gives "007" again.
-                        strwID = Strings.Right("000" & intCount, 3)
+                        strLabelCount = Strings.Right("000" & intCount, 3)
                         ' A new code is TagNo, then the Julian date, then the time as HHmmss, then
                         ' a three-digit counter, padded with zeros and cut to 24 characters. This
                         ' keeps it free of spaces so it stays scannable. For example, TagNo "040"
                         ' on the seventh row gets "007" before the zero padding. A long TagNo can
                         ' push the counter or the time past the 24-character cut.
-                        strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strwID & "000000000000000000000000000000", 24)
+                        strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strLabelCount & "000000000000000000000000000000", 24)
                     Else
                         strRFiD = objRowDbxRFiD.Item("TagRFiD")
                     End If
@@ -122,7 +122,7 @@ Partial Public Class frmMainReader_V2
                     ' The code is saved back on every row, including reused ones. This happens
                     ' before the CSV is written, so a later failure leaves the new codes stored
                     ' and they are reused on the next print.
-                    clsDbhTag.Update(intSourceID, New SqlParameter("@TagRFiD", strRFiD))
+                    clsDbhTag.Update(guidTagID, New SqlParameter("@TagRFiD", strRFiD))
 
                 Next
 
@@ -189,14 +189,14 @@ Partial Public Class frmMainReader_V2
             objTable.Columns.Add(objColumnQuantity)
 
             Dim objRowDbxRFiD As DataRow
-            Dim intSourceID As System.Guid
+            Dim guidTagID As System.Guid
             Dim intCount As Integer = 0
 
             objDataSetTag = GetDataset()
 
             For Each objRowDbxRFiD In objDataSetTag.Tables(0).Rows
                 objRow = objTable.NewRow
-                intSourceID = objRowDbxRFiD.Item("TagID")
+                guidTagID = objRowDbxRFiD.Item("TagID")
                 objRow.Item("GrowerNo") = objRowDbxRFiD.Item("TagGrowerNo")
                 objRow.Item("LotNo") = objRowDbxRFiD.Item("TagLotNo")
                 objRow.Item("TagNo") = objRowDbxRFiD.Item("TagTagNo")
@@ -204,13 +204,13 @@ Partial Public Class frmMainReader_V2
 
                 'Check to see if RFiD is already exist in database
                 'if not then create RFiD array to obtain a new pseudo barcode number
-                Dim strwID As String
+                Dim strLabelCount As String
                 Dim strRFiD As String
                 ' Same RFiD rule as the main routine: reuse a stored code, otherwise build a
                 ' 24-character one from TagNo, date, time and a three-digit counter.
                 If String.IsNullOrEmpty(objRowDbxRFiD.Item("TagRFiD")) Then
-                    strwID = Strings.Right("000" & intCount, 3)
-                    strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strwID & "000000000000000000000000000000", 24)
+                    strLabelCount = Strings.Right("000" & intCount, 3)
+                    strRFiD = Strings.Left(objRowDbxRFiD.Item("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss") & strLabelCount & "000000000000000000000000000000", 24)
                 Else
                     strRFiD = objRowDbxRFiD.Item("TagRFiD")
                 End If
@@ -223,7 +223,7 @@ Partial Public Class frmMainReader_V2
                 objRow.Item("Quantity") = 1
 
                 objTable.Rows.Add(objRow)
-                clsDbhTag.Update(intSourceID, New SqlParameter("@TagRFiD", strRFiD))
+                clsDbhTag.Update(guidTagID, New SqlParameter("@TagRFiD", strRFiD))
 
             Next
 

@@ -10,7 +10,7 @@ Partial Public Class frmMainReader_V2
     Private Sub bg_ReadRFiD1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_ReadRFiD1.ProgressChanged
 
         ' Progress value 1 goes to the entry label; any other value goes to the exit label.
-        Select Case CInt(e.ProgressPercentage.ToString())
+        Select Case e.ProgressPercentage
             Case 1
                 lblEntry.Text = e.UserState
             Case Else
@@ -64,8 +64,8 @@ Partial Public Class frmMainReader_V2
     ' ----------------------------------------------------
     Private Sub bg_ReadRFiD2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg_ReadRFiD2.DoWork
 
-        Dim strArray() As String, intBookingNo As Integer, strSplitArray() As String, intPalletNo As Integer
-        Dim strNewBatchNumber As String, chrDirection As Char, dteFullDate As Date, dteCurrent As Date
+        Dim strArray() As String, i As Integer, strSplitArray() As String, j As Integer
+        Dim strCurBatch As String, chrDirection As Char, dteCurBatch As Date, dteCurrent As Date
         Dim chrTagDirection As Char
         Dim strTagID As String
 
@@ -91,12 +91,12 @@ Partial Public Class frmMainReader_V2
                 Else
                     ' This rebuilds the yyMMddHHmmss batch number as day-first text:
                     ' "170618143005" becomes "18/06/17 14:30:05", read day-first whatever the culture.
-                    strNewBatchNumber = Mid$(m_strBatchNumber, 5, 2) & "/" & Mid$(m_strBatchNumber, 3, 2) & "/" & Mid$(m_strBatchNumber, 1, 2) & " " & _
+                    strCurBatch = Mid$(m_strBatchNumber, 5, 2) & "/" & Mid$(m_strBatchNumber, 3, 2) & "/" & Mid$(m_strBatchNumber, 1, 2) & " " & _
                                         Mid$(m_strBatchNumber, 7, 2) & ":" & Mid$(m_strBatchNumber, 9, 2) & ":" & Mid$(m_strBatchNumber, 11, 2)
-                    dteFullDate = Date.ParseExact(strNewBatchNumber, "dd/MM/yy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+                    dteCurBatch = Date.ParseExact(strCurBatch, "dd/MM/yy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
                     dteCurrent = Now()
                     ' check time different between date scan and current time >= polling timer -> new batchnumber
-                    If DateDiff(DateInterval.Second, dteFullDate, dteCurrent) >= m_intBatchPollingTimer Then
+                    If DateDiff(DateInterval.Second, dteCurBatch, dteCurrent) >= m_intBatchPollingTimer Then
                         m_strBatchNumber = Format$(Now(), "yyMMddHHmmss")
                     Else
                         ' keep current batch no
@@ -104,7 +104,7 @@ Partial Public Class frmMainReader_V2
                 End If
 
                 ' Get RFiD Data from Reader 
-                ' Read the RFID tags from the reader and save them into the tblBuffer Table 
+                ' Read the RFID tags from the reader and save them into the hBuffer Table 
                 m_strRFiDData = nsAlienRFID2.TagList
                 ' The reader answers "(No Tags)" when nothing is in range. No database work is
                 ' done and the loop keeps polling.
@@ -114,8 +114,8 @@ Partial Public Class frmMainReader_V2
                     Using cn As New SqlClient.SqlConnection(g_strConnectionString)
                         cn.Open()
                         chrDirection = "X"
-                        For intBookingNo = 0 To strArray.Length - 1
-                            strSplitArray = Split(strArray(intBookingNo), ",")
+                        For i = 0 To strArray.Length - 1
+                            strSplitArray = Split(strArray(i), ",")
                             strTagID = Replace(strSplitArray(0), "Tag:", "")
                             chrDirection = clsDbhBuffer.GetDirection(cn, strTagID, m_strBatchNumber)
                             If chrDirection <> "X" Then
@@ -125,8 +125,8 @@ Partial Public Class frmMainReader_V2
                         If chrDirection = "X" Then
                             chrDirection = "I"
                         End If
-                        For intPalletNo = 0 To strArray.Length - 1
-                            strSplitArray = Split(strArray(intPalletNo), ",")
+                        For j = 0 To strArray.Length - 1
+                            strSplitArray = Split(strArray(j), ",")
                             ' Spaces are stripped here before the buffer lookup and insert.
                             strTagID = Replace(strSplitArray(0), "Tag:", "")
                             strTagID = Replace(strTagID, " ", "")
@@ -157,7 +157,7 @@ Partial Public Class frmMainReader_V2
                             ' Insert Buffer LOG
                             clsDbhBufferLog.Insert(cn, m_strBatchNumber, strTagID, m_strReaderName2, m_strReaderNumber2, chrTagDirection, 0, 0, Now(), Now())
 
-                        Next intPalletNo
+                        Next j
                         cn.Close()
                     End Using
 
@@ -254,7 +254,7 @@ Partial Public Class frmMainReader_V2
     ' ----------------------------------------------------
     Private Sub bg_ReadRFiD2_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_ReadRFiD2.ProgressChanged
 
-        Select Case CInt(e.ProgressPercentage.ToString())
+        Select Case e.ProgressPercentage
             Case 1
                 lblEntry.Text = e.UserState
             Case Else
@@ -491,7 +491,7 @@ Partial Public Class frmMainReader_V2
     ' ----------------------------------------------------
     ' Name:         Populate_dg
     ' Date:         13 Jun 2017
-    ' Comment:      Populate Data Display from the tblBuffer Table
+    ' Comment:      Populate Data Display from the hBuffer Table
     ' ----------------------------------------------------
     Private Sub Populate_dg()
 
@@ -544,8 +544,8 @@ Partial Public Class frmMainReader_V2
     ' Comment:      Refresh Field
     ' ----------------------------------------------------
     Private Sub m_tmrRefreshStatus_Tick(sender As Object, e As System.EventArgs) Handles m_tmrRefreshStatus.Tick
-        ' The timer stops itself here. bg_ReadRFiD2_RunWorkerCompleted turns it back on after
-        ' running the check.
+        ' The timer stops itself here. Whichever reader's RunWorkerCompleted runs the check turns it
+        ' back on.
         m_tmrRefreshStatus.Enabled = False
         m_blnHealthCheck = True
     End Sub
@@ -568,8 +568,8 @@ Partial Public Class frmMainReader_V2
     ' Comment:      Open Reader Configuration Form
     ' ----------------------------------------------------
     Private Sub ReaderConfigurationToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles ReaderConfigurationToolStripMenuItem.Click
-        ' All workers are stopped before the dialog opens and restarted after it closes. The
-        ' reader workers restart with the IP addresses read at load time.
+        ' All workers but the import worker are stopped before the dialog opens and restarted after
+        ' it closes. The reader workers restart with the IP addresses read at load time.
         bg_ReadRFiD1_Stop()
         bg_ReadRFiD2_Stop()
         bg_WebService_Stop()

@@ -50,21 +50,21 @@ Partial Public Class frmMainReader_V2
     Private Sub URLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLToolStripMenuItem.Click
 
         Dim prompt As String
-        Dim newPath As String
-        Dim currentPath As String
+        Dim newURL As String
+        Dim currentURL As String
 
         prompt = "Enter web serivce url"
-        currentPath = clsDbhConfiguration.GetValue("wsURL")
-        If String.IsNullOrEmpty(currentPath) Then
-            currentPath = "[Blank]"
+        currentURL = clsDbhConfiguration.GetValue("wsURL")
+        If String.IsNullOrEmpty(currentURL) Then
+            currentURL = "[Blank]"
         End If
-        newPath = InputBox(prompt, "Web Serivce URL", currentPath)
-        If newPath = "" OrElse newPath = "[Blank]" Then Exit Sub
-        currentPath = clsDbhConfiguration.GetValue("wsURL")
-        If String.IsNullOrEmpty(currentPath) Then
-            clsDbhConfiguration.Insert("wsURL", newPath, "Web service url")
+        newURL = InputBox(prompt, "Web Serivce URL", currentURL)
+        If newURL = "" OrElse newURL = "[Blank]" Then Exit Sub
+        currentURL = clsDbhConfiguration.GetValue("wsURL")
+        If String.IsNullOrEmpty(currentURL) Then
+            clsDbhConfiguration.Insert("wsURL", newURL, "Web service url")
         Else
-            clsDbhConfiguration.Update("wsURL", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", newPath))
+            clsDbhConfiguration.Update("wsURL", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", newURL))
         End If
 
     End Sub
@@ -113,40 +113,40 @@ Partial Public Class frmMainReader_V2
     Private Sub SyncARGTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SyncARGTToolStripMenuItem.Click
 
         Dim strPromt As String
-        Dim intNewTimerValue As String
-        Dim intCurrentTimerValue As String
+        Dim strNewTimerValue As String
+        Dim strCurrentTimerValue As String
 
 
         strPromt = "Enter Sync ARGT Timer in hours"
-        intCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
-        If String.IsNullOrEmpty(intCurrentTimerValue) Then
+        strCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
+        If String.IsNullOrEmpty(strCurrentTimerValue) Then
             ' Shown as the dialog default only. Nothing is stored until the user enters a numeric
             ' value.
-            intCurrentTimerValue = 30
+            strCurrentTimerValue = 30
         End If
 RevalidateInput:
-        intNewTimerValue = InputBox(strPromt, "Sync ARGT Timer", intCurrentTimerValue)
+        strNewTimerValue = InputBox(strPromt, "Sync ARGT Timer", strCurrentTimerValue)
         ' InputBox returns "" on Cancel, so empty input leaves without saving. Any other
         ' non-numeric text re-prompts.
-        If Not IsNumeric(intNewTimerValue) Then
-            If String.IsNullOrEmpty(intNewTimerValue) Then
+        If Not IsNumeric(strNewTimerValue) Then
+            If String.IsNullOrEmpty(strNewTimerValue) Then
                 Exit Sub
             Else
                 strPromt = "Value has to be numeric only. Enter Sync ARGT Timer in hours"
                 GoTo RevalidateInput
             End If
         Else
-            intCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
-            If String.IsNullOrEmpty(intCurrentTimerValue) Then
+            strCurrentTimerValue = clsDbhConfiguration.GetValue("SyncARGTTimer")
+            If String.IsNullOrEmpty(strCurrentTimerValue) Then
                 ' IsNumeric accepts decimals, and CInt rounds them to even, so "2.5" is stored as
                 ' 2 and "3.5" as 4.
-                clsDbhConfiguration.Insert("SyncARGTTimer", CInt(intNewTimerValue), "Sync ARGT Timer - in number of hours")
+                clsDbhConfiguration.Insert("SyncARGTTimer", CInt(strNewTimerValue), "Sync ARGT Timer - in number of hours")
             Else
-                clsDbhConfiguration.Update("SyncARGTTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(intNewTimerValue)))
+                clsDbhConfiguration.Update("SyncARGTTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(strNewTimerValue)))
             End If
             ' Only this timer keeps an in-memory copy. The rescan timer below is written to
             ' configuration alone.
-            m_intSyncARGTTimer = CInt(intNewTimerValue)
+            m_intSyncARGTTimer = CInt(strNewTimerValue)
         End If
 
     End Sub
@@ -154,29 +154,29 @@ RevalidateInput:
     Private Sub RescanTimerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RescanTimerToolStripMenuItem.Click
 
         Dim strPromt As String
-        Dim intNewTimerValue As String
-        Dim intCurrentTimerValue As String
+        Dim strNewTimerValue As String
+        Dim strCurrentTimerValue As String
 
         strPromt = "Enter Sync Rescan Timer in minutes"
-        intCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
-        If String.IsNullOrEmpty(intCurrentTimerValue) Then
-            intCurrentTimerValue = 30
+        strCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
+        If String.IsNullOrEmpty(strCurrentTimerValue) Then
+            strCurrentTimerValue = 30
         End If
 RevalidateInput:
-        intNewTimerValue = InputBox(strPromt, "Rescan Timer", intCurrentTimerValue)
-        If Not IsNumeric(intNewTimerValue) Then
-            If String.IsNullOrEmpty(intNewTimerValue) Then
+        strNewTimerValue = InputBox(strPromt, "Rescan Timer", strCurrentTimerValue)
+        If Not IsNumeric(strNewTimerValue) Then
+            If String.IsNullOrEmpty(strNewTimerValue) Then
                 Exit Sub
             Else
                 strPromt = "Value has to be numeric only. Enter Rescan Timer in minutes"
                 GoTo RevalidateInput
             End If
         Else
-            intCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
-            If String.IsNullOrEmpty(intCurrentTimerValue) Then
-                clsDbhConfiguration.Insert("ReturnTimer", CInt(intNewTimerValue), "Rescan Timer in minutes")
+            strCurrentTimerValue = clsDbhConfiguration.GetValue("ReturnTimer")
+            If String.IsNullOrEmpty(strCurrentTimerValue) Then
+                clsDbhConfiguration.Insert("ReturnTimer", CInt(strNewTimerValue), "Rescan Timer in minutes")
             Else
-                clsDbhConfiguration.Update("ReturnTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(intNewTimerValue)))
+                clsDbhConfiguration.Update("ReturnTimer", New System.Data.SqlClient.SqlParameter("@ConfigurationValue", CInt(strNewTimerValue)))
             End If
         End If
 
@@ -226,9 +226,8 @@ RevalidateInput:
         Dim strImportFile2 As String
         Dim strImportFile3 As String
         Dim di As IO.DirectoryInfo
-        Dim diar1 As IO.FileInfo()
-        Dim dra As IO.FileInfo
-        Dim ScanPrinter As New clsBartenderCommand
+        Dim aryFiles As IO.FileInfo()
+        Dim fiFile As IO.FileInfo
         Dim vehid As Guid
         Dim strARGTVehicleCarrierNo As String
         Dim strARGTVehicleCarrierName As String
@@ -261,20 +260,20 @@ RevalidateInput:
                 System.Threading.Thread.Sleep(CInt(strDelayTime))
                 ' GetFiles returns a snapshot. Each handled file is deleted after import so the
                 ' next pass does not import it again.
-                diar1 = di.GetFiles
-                For Each dra In diar1
+                aryFiles = di.GetFiles
+                For Each fiFile In aryFiles
                     'CSV files may arrive with csv extension, but it might also arrive interpreted as .txt files so we have to assume both
 
-                    strFileName = LCase(dra.Name)
+                    strFileName = LCase(fiFile.Name)
                     ' Matching is a case-insensitive substring test, checked in this order. A name
                     ' containing both tag patterns is treated as tag file 1, and tag files take
                     ' precedence over the vehicle file.
                     If InStr(strFileName, strImportFile1) > 0 And Not String.IsNullOrEmpty(strImportFile1) Then
-                        '' Print folder 1
+                        '' Tag file 1
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
-                        ' Collapses the doubled separator from a path set with a trailing
-                        ' backslash, e.g. "C:\Import\" & "\" & "a.csv" gives "C:\Import\a.csv".
+                        m_strSource = IO.Path.Combine(strFilePath, fiFile.Name)
+                        ' Collapses any doubled backslash already in the configured path (Path.Combine adds
+                        ' no separator when the path ends in one).
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ' The path keeps the file's real name, so that File.Delete finds it;
                         ' ValidateImportFile matches its extension case-insensitively.
@@ -298,9 +297,9 @@ RevalidateInput:
                         End If
 
                     ElseIf InStr(strFileName, strImportFile2) > 0 And Not String.IsNullOrEmpty(strImportFile2) Then
-                        '' Print folder 2 
+                        '' Tag file 2 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
+                        m_strSource = IO.Path.Combine(strFilePath, fiFile.Name)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ds = ValidateImportFile(m_strSource)
                         If ds.Tables.Count = 0 Then Continue For
@@ -323,7 +322,7 @@ RevalidateInput:
                         '' Vehicle file
 
                         System.Threading.Thread.Sleep(CInt(strDelayTime))
-                        m_strSource = IO.Path.Combine(strFilePath, dra.Name)
+                        m_strSource = IO.Path.Combine(strFilePath, fiFile.Name)
                         m_strSource = Replace(m_strSource, "\\", "\")
                         ' Removes the previous copy of this fixed-path file before the new vehicle
                         ' file is read, then pauses one second.
@@ -340,11 +339,11 @@ RevalidateInput:
                             con.Open()
                             ' Columns are read by position: 0 vehicle code, 1 carrier number, 2
                             ' carrier name, 3 entry number. Every row needs at least four columns.
-                            For rowCount = 0 To ds.Tables(0).Rows.Count - 1
-                                strVehicleCode = ds.Tables(0).Rows(rowCount).Item(0)
-                                strARGTVehicleCarrierNo = ds.Tables(0).Rows(rowCount).Item(1)
-                                strARGTVehicleCarrierName = ds.Tables(0).Rows(rowCount).Item(2)
-                                strARGTVehicleEntryNo = ds.Tables(0).Rows(rowCount).Item(3)
+                            For intRow = 0 To ds.Tables(0).Rows.Count - 1
+                                strVehicleCode = ds.Tables(0).Rows(intRow).Item(0)
+                                strARGTVehicleCarrierNo = ds.Tables(0).Rows(intRow).Item(1)
+                                strARGTVehicleCarrierName = ds.Tables(0).Rows(intRow).Item(2)
+                                strARGTVehicleEntryNo = ds.Tables(0).Rows(intRow).Item(3)
                                 vehid = clsDbxVehicle.GetID(con, strVehicleCode)
                                 ' Comparing a Guid with Nothing tests against Guid.Empty. An empty
                                 ' ID sends the vehicle to the insert branch.
@@ -432,13 +431,13 @@ RevalidateInput:
         Dim myGeneralMethods As New clsGeneralMethods
         Dim ds As New System.Data.DataSet
         Dim arrImportFile() As String
-        Dim arrImportFileLenght As Integer
+        Dim intLastIndex As Integer
 
         ' A path without a dot yields one element, so the whole path is compared.
         arrImportFile = Split(strImportFile, ".")
-        arrImportFileLenght = arrImportFile.Length - 1
+        intLastIndex = arrImportFile.Length - 1
 
-        Select Case LCase(arrImportFile(arrImportFileLenght))
+        Select Case LCase(arrImportFile(intLastIndex))
             Case "csv"
                 'File type is CSV
                 ds = myGeneralMethods.ConvertcsvToDataset(strImportFile, "Tag", ",")
@@ -466,7 +465,6 @@ RevalidateInput:
     Private Function GetDataset() As System.Data.DataSet
 
         Dim ds As New System.Data.DataSet
-        Dim blnReturnLoop As Boolean = True
         Dim strTagNo As String
         Dim strTagRFiD As String
         Dim strGrowerName As String
@@ -528,12 +526,11 @@ RevalidateInput:
 
         Dim x As Integer
         Dim ds As System.Data.DataSet
-        Dim g_Guid As System.Guid
+        Dim guidTagID As System.Guid
         Dim strDefaultDevice As String
         Dim webservice As New clsWebService
         Dim strStatusMessage As String = ""
         Dim strFileFullPathTemplate As String = ""
-        Dim myBarTender As New clsBarTender
         Dim strSelectedPrinter As String = ""
         Dim objBartender As New clsBartenderCommand
         Dim strTagNo As String
@@ -591,14 +588,14 @@ RevalidateInput:
 
                 For x = 0 To ds.Tables(0).Rows.Count - 1
 
-                    g_Guid = ds.Tables(0).Rows(x).Item("TagID")
+                    guidTagID = ds.Tables(0).Rows(x).Item("TagID")
                     strTagNo = ds.Tables(0).Rows(x).Item("TagTagNo")
                     strRFiDTag = ds.Tables(0).Rows(x).Item("TagRFiD")
 
                     ' A row is flagged as sent only when UpdateRFiD returns True. Rows that fail
                     ' are left unflagged.
                     If webservice.UpdateRFiD(strTagNo, strRFiDTag, strDefaultDevice, "", strStatusMessage) Then
-                        clsDbhTag.Update(g_Guid, New System.Data.SqlClient.SqlParameter("@TagSentToNav", True))
+                        clsDbhTag.Update(guidTagID, New System.Data.SqlClient.SqlParameter("@TagSentToNav", True))
                     End If
 
                 Next

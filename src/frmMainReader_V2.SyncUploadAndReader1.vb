@@ -24,7 +24,7 @@ Partial Public Class frmMainReader_V2
 
         Try
             ' m_intSyncARGTTimer is in hours (3 when none is saved). The timer stays off while a
-            ' sync runs and is switched back on only after a sync completes without error or cancel.
+            ' sync runs and is switched back on when a sync ends, with or without an error, but not after a cancel.
             m_tmrARGTSync.Interval = m_intSyncARGTTimer * 3600000
             m_tmrARGTSync.Enabled = False
 
@@ -154,7 +154,7 @@ Partial Public Class frmMainReader_V2
                                     " WHERE(hBuffer.BufferIsSent = @BufferIsSent)" & _
                                     " ORDER BY BufferCreated"
 
-            'Get BufferEvents Tracking (msEvents)
+            'Get the unsent hBuffer rows
             Using cnSelect As New SqlClient.SqlConnection(g_strConnectionString)
 
                 Dim cmdSelect As New SqlClient.SqlCommand(strSql, cnSelect)
@@ -250,7 +250,7 @@ Partial Public Class frmMainReader_V2
 
                 cnUpdate.Close()
 
-                'Cleanup Events
+                'Wait before the next pass
                 lngTickCount = Environment.TickCount
                 ' This gives one pass per minute. The worker waits 60000 ms before completing,
                 ' which triggers the restart, and stops waiting as soon as a cancel is requested.
@@ -368,8 +368,8 @@ Partial Public Class frmMainReader_V2
                 Dim chrCurBatchDirection As Char
                 Dim chrTagDirection As Char
 
-                Dim lightFieldsStr() As String
-                Dim lightFields() As String
+                Dim strTagLines() As String
+                Dim strTagFields() As String
 
                 Dim midField(10) As String
 
@@ -378,7 +378,7 @@ Partial Public Class frmMainReader_V2
                     m_strBatchNumber = Format(Now(), "yyMMddHHmmss")
                 Else
                     'Check if the batch is greater than polling time from last scan
-                    'Convert to Date - 15/05/2010 15:09:31
+                    'Convert to Date - 10/05/15 15:09:31
                     midField(0) = Mid(m_strBatchNumber, 5, 2)
                     midField(1) = "/"
                     midField(2) = Mid(m_strBatchNumber, 3, 2)
@@ -413,9 +413,9 @@ Partial Public Class frmMainReader_V2
 
                 Else
 
-                    lightFieldsStr = Split(m_strRFiDData, vbNewLine)    'Format example - "Tag:X1 X2 X3 X4 X5 X6 X7 X8 X9, YYY-MM-DD HH:MM:SS"
+                    strTagLines = Split(m_strRFiDData, vbNewLine)    'Format example - "Tag:X1 X2 X3 X4 X5 X6 X7 X8 X9, YYY-MM-DD HH:MM:SS"
 
-                    'Get Batch Light Direction (O or I)
+                    'Get Batch Direction (O or I)
 
                     Using cnBufferSelect As New SqlClient.SqlConnection(g_strConnectionString)
 
@@ -423,10 +423,10 @@ Partial Public Class frmMainReader_V2
 
                         chrCurBatchDirection = "X"
 
-                        For i = 0 To lightFieldsStr.Length - 1
+                        For i = 0 To strTagLines.Length - 1
 
-                            lightFields = Split(lightFieldsStr(i), ",", , CompareMethod.Binary)
-                            strTag = Replace(lightFields(0), "Tag:", "")
+                            strTagFields = Split(strTagLines(i), ",", , CompareMethod.Binary)
+                            strTag = Replace(strTagFields(0), "Tag:", "")
 
                             chrCurBatchDirection = clsDbhBuffer.GetDirection(cnBufferSelect, strTag, m_strBatchNumber)
 
@@ -440,11 +440,11 @@ Partial Public Class frmMainReader_V2
                             chrCurBatchDirection = "I"
                         End If
 
-                        'Get Light Buffers
-                        For j = 0 To lightFieldsStr.Length - 1
+                        'Buffer and log each tag
+                        For j = 0 To strTagLines.Length - 1
 
-                            lightFields = Split(lightFieldsStr(j), ",", , CompareMethod.Binary)
-                            strTag = Replace(lightFields(0), "Tag:", "")
+                            strTagFields = Split(strTagLines(j), ",", , CompareMethod.Binary)
+                            strTag = Replace(strTagFields(0), "Tag:", "")
                             strTag = Replace(strTag, " ", "")
                             chrTagDirection = chrCurBatchDirection
 

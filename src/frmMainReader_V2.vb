@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Windows.Forms
-Imports Alien
+Imports nsAlienRFID2
 Imports System.IO
 Imports System.Threading
 Imports Microsoft.VisualBasic
@@ -69,8 +69,8 @@ Partial Public Class frmMainReader_V2
     Dim m_intSyncARGTTimer As Integer
     Dim TagImportPath_Monitor As IO.FileSystemWatcher
     ''' <summary>
-    ''' This reads the "TagImportPath1" setting only once, as a field initializer, when the form is
-    ''' constructed. A later change to the setting is not seen by this instance.
+    ''' This reads the "TagImportPath1" setting once, as a field initializer, when the form is
+    ''' constructed, and nothing reads it after that: bgImport_DoWork reads the setting itself.
     ''' </summary>
     Dim strTagImportPath As String = clsAppConfigSettings.ReadSetting("TagImportPath1")
     Private m_strSource As String
