@@ -224,9 +224,8 @@ Partial Public Class frmMainReader
                     strLabelCount = Microsoft.VisualBasic.Right("000" & CStr(intLabelCount), 3)
                     ' New RFID is the tag number, the Julian date, the time as HHmmss and a
                     ' three-digit running count, padded with zeros and cut to 24 characters. Count
-                    ' 7 becomes "007"; count 1000 becomes "000", so counts wrap after 999. "hh" is
-                    ' a 12-hour clock. A long tag number pushes the time and count past the
-                    ' 24-character cut.
+                    ' 7 becomes "007"; count 1000 becomes "000", so counts wrap after 999. A long
+                    ' tag number pushes the time and count past the 24-character cut.
                     strRFiD = Microsoft.VisualBasic.Left(row("TagTagNo") & clsGeneralMethods.ConvertDateToJulian(Now()) & _
                                   Format(Now, "HHmmss") & strLabelCount & "000000000000000000000000000000", 24)
                 Else

@@ -14,19 +14,14 @@ Partial Public Class frmMainReader
     Private Sub bg_ReadRFiD1_DoWork(sender As Object, e As DoWorkEventArgs) Handles bg_ReadRFiD1.DoWork
         Dim strArr() As String
         Dim strArr2() As String
-        Dim strKey As String
-        Dim dtmObj As DateTime
+        Dim strBatchTime As String
+        Dim dtmLastCrossing As DateTime
         Dim dtmLast As DateTime
         Dim dtmNow As DateTime
         Dim strTime As String
-        Dim strDate As String
         Dim strTagID As String
         Dim strPortActive As String
-        Dim strResult As String
-        Dim longDate As Long
-        Dim strArr3() As String
         Dim chrDirection As Char
-        Dim chrLast As Char
         Dim chrTagDirection As Char
 
         ' The exit flag is reset on every start. The worker instance is new each time, but the
@@ -68,12 +63,12 @@ Partial Public Class frmMainReader
                                     cn.Open()
 
                                     'Record New Entry
-                                    dtmObj = clsDbhPhotocell.GetLastEntryDatetime(cn)
+                                    dtmLastCrossing = clsDbhPhotocell.GetLastEntryDatetime(cn)
 
                                     ' Holding the barrier active repeats this branch every 100 ms.
                                     ' The 30-second gap stops those passes from recording more
                                     ' than one entry. Reconcile still runs on every active pass.
-                                    If DateDiff(DateInterval.Second, dtmObj, Now) >= 30 Then
+                                    If DateDiff(DateInterval.Second, dtmLastCrossing, Now) >= 30 Then
                                         clsDbhPhotocell.Insert(cn, "I", Now, True, False)
                                     End If
                                     clsDbhPhotocell.Reconcile(cn)
@@ -97,9 +92,9 @@ Partial Public Class frmMainReader
                                     cn.Open()
 
                                     'Record New Entry
-                                    dtmObj = clsDbhPhotocell.GetLastEntryDatetime(cn)
+                                    dtmLastCrossing = clsDbhPhotocell.GetLastEntryDatetime(cn)
 
-                                    If DateDiff(DateInterval.Second, dtmObj, Now) >= 30 Then
+                                    If DateDiff(DateInterval.Second, dtmLastCrossing, Now) >= 30 Then
                                         clsDbhPhotocell.Insert(cn, "O", Now, True, False)
                                     End If
                                     clsDbhPhotocell.Reconcile(cn)
@@ -117,14 +112,14 @@ Partial Public Class frmMainReader
                 If String.IsNullOrEmpty(m_strBatchNumber1) = True Then
                     ' A batch number is the Julian date text followed by the HHmmss time. The
                     ' batch check below depends on the time being the final six characters.
-                    m_strBatchNumber1 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
+                    m_strBatchNumber1 = clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss")
                 Else
                     ' The last six characters of the batch number are the HHmmss time it was
                     ' opened. They are rebuilt as a time on today's date, or yesterday's when that
                     ' lies ahead (a batch opened before midnight), to measure how old the batch is.
-                    strKey = Microsoft.VisualBasic.Right(m_strBatchNumber1, 6)
+                    strBatchTime = Microsoft.VisualBasic.Right(m_strBatchNumber1, 6)
 
-                    strTime = Mid(strKey, 1, 2) & ":" & Mid(strKey, 3, 2) & ":" & Mid(strKey, 5, 2)
+                    strTime = Mid(strBatchTime, 1, 2) & ":" & Mid(strBatchTime, 3, 2) & ":" & Mid(strBatchTime, 5, 2)
                     dtmLast = Today.Add(TimeSpan.Parse(strTime))
                     dtmNow = Now
                     If dtmLast > dtmNow Then dtmLast = dtmLast.AddDays(-1)
@@ -132,7 +127,7 @@ Partial Public Class frmMainReader
                     ' Example: a batch ending "140509" with m_intBatchPollingTimer = 300 is kept
                     ' until 14:10:09. From then on the next pass opens a new batch.
                     If DateDiff(DateInterval.Second, dtmLast, dtmNow) >= m_intBatchPollingTimer Then
-                        m_strBatchNumber1 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
+                        m_strBatchNumber1 = clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss")
                     End If
                 End If
 
@@ -276,7 +271,7 @@ Partial Public Class frmMainReader
     End Sub
     Private Sub bg_ReadRFiD1_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bg_ReadRFiD1.ProgressChanged
         ' Progress value 1 updates the entry label. Any other value updates the exit label.
-        Select Case CInt(e.ProgressPercentage.ToString())
+        Select Case e.ProgressPercentage
             Case 1
                 'EntryPort
                 lblEntry.Text = e.UserState
@@ -324,19 +319,14 @@ Partial Public Class frmMainReader
     Private Sub bg_ReadRFiD2_DoWork(sender As Object, e As DoWorkEventArgs) Handles bg_ReadRFiD2.DoWork
         Dim strArr() As String
         Dim strArr2() As String
-        Dim strKey As String
-        Dim dtmObj As DateTime
+        Dim strBatchTime As String
+        Dim dtmLastCrossing As DateTime
         Dim dtmLast As DateTime
         Dim dtmNow As DateTime
         Dim strTime As String
-        Dim strDate As String
         Dim strTagID As String
         Dim strPortActive As String
-        Dim strResult As String
-        Dim longDate As Long
-        Dim strArr3() As String
         Dim chrDirection As Char
-        Dim chrLast As Char
         Dim chrTagDirection As Char
 
         m_blnExitRF2 = False
@@ -372,9 +362,9 @@ Partial Public Class frmMainReader
                                     cn.Open()
 
                                     'Record New Entry
-                                    dtmObj = clsDbhPhotocell.GetLastEntryDatetime(cn)
+                                    dtmLastCrossing = clsDbhPhotocell.GetLastEntryDatetime(cn)
 
-                                    If DateDiff(DateInterval.Second, dtmObj, Now) >= 30 Then
+                                    If DateDiff(DateInterval.Second, dtmLastCrossing, Now) >= 30 Then
                                         clsDbhPhotocell.Insert(cn, "I", Now, True, False)
                                     End If
                                     clsDbhPhotocell.Reconcile(cn)
@@ -398,9 +388,9 @@ Partial Public Class frmMainReader
                                     cn.Open()
 
                                     'Record New Entry
-                                    dtmObj = clsDbhPhotocell.GetLastEntryDatetime(cn)
+                                    dtmLastCrossing = clsDbhPhotocell.GetLastEntryDatetime(cn)
 
-                                    If DateDiff(DateInterval.Second, dtmObj, Now) >= 30 Then
+                                    If DateDiff(DateInterval.Second, dtmLastCrossing, Now) >= 30 Then
                                         clsDbhPhotocell.Insert(cn, "O", Now, True, False)
                                     End If
                                     clsDbhPhotocell.Reconcile(cn)
@@ -415,17 +405,17 @@ Partial Public Class frmMainReader
 
                 'Start New Batch
                 If String.IsNullOrEmpty(m_strBatchNumber2) = True Then
-                    m_strBatchNumber2 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
+                    m_strBatchNumber2 = clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss")
                 Else
-                    strKey = Microsoft.VisualBasic.Right(m_strBatchNumber2, 6)
+                    strBatchTime = Microsoft.VisualBasic.Right(m_strBatchNumber2, 6)
 
-                    strTime = Mid(strKey, 1, 2) & ":" & Mid(strKey, 3, 2) & ":" & Mid(strKey, 5, 2)
+                    strTime = Mid(strBatchTime, 1, 2) & ":" & Mid(strBatchTime, 3, 2) & ":" & Mid(strBatchTime, 5, 2)
                     dtmLast = Today.Add(TimeSpan.Parse(strTime))
                     dtmNow = Now
                     If dtmLast > dtmNow Then dtmLast = dtmLast.AddDays(-1)
 
                     If DateDiff(DateInterval.Second, dtmLast, dtmNow) >= m_intBatchPollingTimer Then
-                        m_strBatchNumber2 = clsGeneralMethods.ConvertDateToJulian(Now).ToString & Format(Now, "HHmmss")
+                        m_strBatchNumber2 = clsGeneralMethods.ConvertDateToJulian(Now) & Format(Now, "HHmmss")
                     End If
                 End If
 
@@ -546,7 +536,7 @@ Partial Public Class frmMainReader
         End Try
     End Sub
     Private Sub bg_ReadRFiD2_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bg_ReadRFiD2.ProgressChanged
-        Select Case CInt(e.ProgressPercentage.ToString())
+        Select Case e.ProgressPercentage
             Case 1
                 'EntryPort
                 lblEntry.Text = e.UserState

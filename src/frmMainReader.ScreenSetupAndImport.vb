@@ -279,8 +279,8 @@ Partial Public Class frmMainReader
         bg_WebService_Stop()
         bg_ARGTSync_Stop()
 
-        Dim Form As New frmReaderConfiguration
-        Form.ShowDialog()
+        Dim frm As New frmReaderConfiguration
+        frm.ShowDialog()
 
         bg_Photcells_Start()
         bg_WebService_Start()
@@ -515,8 +515,8 @@ Look:
                 clsDbhConfiguration.Update(strKey, objParam)
             End If
 
-            ' The value is in hours and takes effect at once; 3 hours is used at load when nothing
-            ' is stored.
+            ' The value is in hours; 3 hours is used at load when nothing is stored. This copy's
+            ' sync keeps the fixed 3 hours of bg_ARGTSync_Start.
             m_intSyncARGTTimer = CInt(strValue)
         End If
     End Sub
@@ -578,7 +578,7 @@ Look:
         Dim clsBartenderCMD As New clsBartenderCommand
         Try
             Dim strDelayTimer As String
-            Dim dtData As DataSet
+            Dim ds As DataSet
             m_strLabelFormat = ""
 
             ' DelayTimer, the import path and both file patterns are read once when the worker
@@ -620,13 +620,12 @@ Look:
                         ' begins.
                         System.Threading.Thread.Sleep(strDelayTimer)
                         m_strSource = IO.Path.Combine(strTagImportPath1, strFileName)
-                        ' Joining adds a separator even when the configured path already ends in
-                        ' one; this collapses the pair, e.g. "C:\In\" + "\" + "a.txt" gives
-                        ' "C:\In\\a.txt", which becomes "C:\In\a.txt".
+                        ' Collapses any doubled backslash already in the configured path
+                        ' (Path.Combine adds no separator when the path ends in one).
                         m_strSource = Replace(m_strSource, "\\", "\")
-                        dtData = ValidateImportFile(m_strSource)
+                        ds = ValidateImportFile(m_strSource)
                         ' A file of a type that cannot be read is skipped.
-                        If dtData.Tables.Count = 0 Then Continue For
+                        If ds.Tables.Count = 0 Then Continue For
 
                         ' The import time is stamped after validation and before the rows are
                         ' written.
@@ -637,7 +636,7 @@ Look:
                         ' leaves the Do loop through the outer Catch, and the completed handler
                         ' starts the worker again.
                         Try
-                            clsDbhTag.Import(dtData)
+                            clsDbhTag.Import(ds)
                         Catch ex As Exception
                             Logging("bgImport_DoWork - " & ex.Message)
                         End Try
@@ -651,13 +650,13 @@ Look:
                         System.Threading.Thread.Sleep(strDelayTimer)
                         m_strSource = IO.Path.Combine(strTagImportPath1, strFileName)
                         m_strSource = Replace(m_strSource, "\\", "\")
-                        dtData = ValidateImportFile(m_strSource)
-                        If dtData.Tables.Count = 0 Then Continue For
+                        ds = ValidateImportFile(m_strSource)
+                        If ds.Tables.Count = 0 Then Continue For
 
                         dtImportDateTime = Now()
 
                         Try
-                            clsDbhTag.Import(dtData)
+                            clsDbhTag.Import(ds)
                         Catch ex As Exception
                             Logging("bgImport_DoWork - " & ex.Message)
                         End Try

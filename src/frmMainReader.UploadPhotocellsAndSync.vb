@@ -1,4 +1,3 @@
-Imports ZalbeLio.clsDBQueries
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinGrid
 Imports System.ComponentModel
@@ -55,12 +54,12 @@ Partial Public Class frmMainReader
             Dim id As Guid
             Dim lngBatch As Long
             Dim strRFiD As String
-            Dim strReceivingWareHouse As String
+            Dim strBufferReaderName As String
             Dim strSQL As String
             Dim strTagSerialNo As String
             Dim timerTickCount As Long
             Dim timeDelayMiliSecs As Long
-            Dim ReceivingDock, strHexTagNo As String
+            Dim strErrorMessage, strHexTagNo As String
 
             ' Only unsent buffer rows are selected, oldest first. The inner join means a buffer
             ' row whose RFID has no hTag record is never picked up.
@@ -89,7 +88,7 @@ Partial Public Class frmMainReader
                     id = ds.Tables(0).Rows(intRow).Item("BufferID")
                     strRFiD = ds.Tables(0).Rows(intRow).Item("BufferRFID")
                     lngBatch = ds.Tables(0).Rows(intRow).Item("BufferBatch")
-                    strReceivingWareHouse = ds.Tables(0).Rows(intRow).Item("BufferReaderName")
+                    strBufferReaderName = ds.Tables(0).Rows(intRow).Item("BufferReaderName")
 
                     strTagSerialNo = ds.Tables(0).Rows(intRow).Item("TagTagNo")
                     strHexTagNo = ConvertHexidecimalToString(strRFiD)
@@ -106,9 +105,9 @@ Partial Public Class frmMainReader
                     End Select
 
                     dtCreated = ds.Tables(0).Rows(intRow).Item("BufferCreated")
-                    ReceivingDock = ""
+                    strErrorMessage = ""
 
-                    oWebService.Insert(strRFiD, lngBatch, strReceivingWareHouse, dtCreated, 0, 0, Direction, strTagSerialNo, strHexTagNo, ReceivingDock)
+                    oWebService.Insert(strRFiD, lngBatch, strBufferReaderName, dtCreated, 0, 0, Direction, strTagSerialNo, strHexTagNo, strErrorMessage)
 
                     'Update buffer record to sent = true
                     Call clsDbhBuffer.Update(connUpdateBuffer, id, New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@BufferIsSent", True), New SqlClient.SqlParameter("@BufferSentDateTime", Now)})
@@ -321,7 +320,7 @@ Partial Public Class frmMainReader
     Private Sub bg_Photcells_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bg_Photcells.ProgressChanged
         'Display on screen the progress status for the photocell ports
         Dim intProgressType As Integer
-        intProgressType = e.ProgressPercentage.ToString()
+        intProgressType = e.ProgressPercentage
         ' Progress type 1 updates the entry label. Every other value updates the exit label.
         If intProgressType = 1 Then
             lblEntry.Text = e.UserState
@@ -472,8 +471,8 @@ Partial Public Class frmMainReader
             ' 3 * 60 * 60 * 1000 = 10,800,000 ms, which is 3 hours.
             m_tmrARGTSync.Interval = 3 * 60 * 60 * 1000
             ' The timer stays off while a sync runs so ticks cannot start overlapping workers. It
-            ' is switched back on only after a successful completion, so each gap is measured from
-            ' the end of the previous sync.
+            ' is switched back on when a sync ends, with or without an error (not after a cancel),
+            ' so each gap is measured from the end of the previous sync.
             m_tmrARGTSync.Enabled = False
 
             bg_ARGTSync = New BackgroundWorker

@@ -75,7 +75,7 @@ Partial Public Class frmMainReader
     Private blnARGTSync_Exit As Boolean = False
 
     ''' <summary>
-    ''' Set to local time when the form is created, not when an import starts.
+    ''' Set to local time when the form is created, and again by bgImport_DoWork for each import.
     ''' </summary>
     Private dtImportDateTime As Date = Now
 
