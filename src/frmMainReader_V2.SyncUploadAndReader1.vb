@@ -128,6 +128,7 @@ Partial Public Class frmMainReader_V2
 
     End Sub
     Private Sub bg_WebService_DoWork(ByVal sender As object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bg_WebService.DoWork
+        Dim lngTickCount, lngTicksToSleep As Long
 
         Try
             Dim objWebService As New clsWebService
@@ -142,7 +143,6 @@ Partial Public Class frmMainReader_V2
             Dim lngCurrentBufferBatch As Long
             Dim lngBufferBatch As Long
             Dim strBufferReaderName As String
-            Dim lngTickCount, lngTicksToSleep As Long
             Dim strRFID As String
             Dim strTagNo As String
             Dim blnOk As Boolean
@@ -250,36 +250,31 @@ Partial Public Class frmMainReader_V2
 
                 cnUpdate.Close()
 
-                'Wait before the next pass
-                lngTickCount = Environment.TickCount
-                ' This gives one pass per minute. The worker waits 60000 ms before completing,
-                ' which triggers the restart, and stops waiting as soon as a cancel is requested.
-                lngTicksToSleep = 60000
-
-                ' The difference is taken modulo 2^32, so the wait also ends when the tick count wraps.
-                Do While ((System.Environment.TickCount - lngTickCount) And &HFFFFFFFFL) < lngTicksToSleep
-                    Threading.Thread.Sleep(100)
-                    If bg_WebService.CancellationPending Then
-                        Exit Do
-                    End If
-                Loop
-
             End Using
 
         Catch ex As Exception
 
             ' A caught error is reported as a cancel, so the completed handler restarts the pass,
-            ' after the same 60 second wait, unless a stop was requested.
+            ' after the same 60 second wait below, unless a stop was requested.
             e.Cancel = True
 
             Call clsDbxLogging.Insert(Now, String.Format("ERROR - {0}", ex.Message))
 
-            Dim lngErrorTickCount As Long = Environment.TickCount
-            Do While ((System.Environment.TickCount - lngErrorTickCount) And &HFFFFFFFFL) < 60000 AndAlso Not bg_WebService.CancellationPending
-                Threading.Thread.Sleep(100)
-            Loop
-
         End Try
+
+        'Wait before the next pass
+        lngTickCount = Environment.TickCount
+        ' This gives one pass per minute. The worker waits 60000 ms before completing,
+        ' which triggers the restart, and stops waiting as soon as a cancel is requested.
+        lngTicksToSleep = 60000
+
+        ' The difference is taken modulo 2^32, so the wait also ends when the tick count wraps.
+        Do While ((System.Environment.TickCount - lngTickCount) And &HFFFFFFFFL) < lngTicksToSleep
+            Threading.Thread.Sleep(100)
+            If bg_WebService.CancellationPending Then
+                Exit Do
+            End If
+        Loop
 
         If bg_WebService.CancellationPending Then
             e.Cancel = True
